@@ -1,0 +1,15 @@
+Imports PRINEZOEditor
+Imports PRINEZOEditor.Editor
+Imports Syntax
+Imports SandDock
+Imports System.Windows.Forms
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+#Region " WindowsForms created Code "
+
+#End Region
+
+
+End Class

@@ -1,0 +1,32 @@
+Partial Class OutputRoutines
+    Inherits System.Windows.Forms.Panel
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'OutputRoutines
+        '
+        Me.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Size = New System.Drawing.Size(790, 131)
+        Me.TabIndex = 1
+        Me.Text = "Output"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
