@@ -39,7 +39,9 @@ namespace LanroVio {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OptimizationFinished(LanroVio._IMOPSModelEvents_OptimizationFinishedEventHandler handler) {
+        public event LanroVio._IMOPSModelEvents_OptimizationFinishedEventHandler OptimizationFinished {
+        add {
+            LanroVio._IMOPSModelEvents_OptimizationFinishedEventHandler handler = value;
             // Locks on this instance so that adds, removes and the lazy setup never interleave.
             System.Threading.Monitor.Enter(this);
             try {
@@ -62,7 +64,8 @@ namespace LanroVio {
             }
         }
         
-        public void remove_OptimizationFinished(LanroVio._IMOPSModelEvents_OptimizationFinishedEventHandler handler) {
+        remove {
+            LanroVio._IMOPSModelEvents_OptimizationFinishedEventHandler handler = value;
             System.Threading.Monitor.Enter(this);
             try {
                 // Null before any add or after the last remove, so removing then does nothing.
@@ -96,6 +99,7 @@ namespace LanroVio {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
+        }
         }
         
         public _IMOPSModelEvents_EventProvider(object obj) {

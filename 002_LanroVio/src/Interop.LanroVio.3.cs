@@ -439,5 +439,72 @@ namespace LanroVio
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [TypeLibFunc(((short)(64)))]
         void _WriteAMPLSolStub([MarshalAs(UnmanagedType.BStr)] string StubFileName);
+    
+        // The members below are properties the studio reads and writes that the type library
+        // declarations above did not carry; they follow every declared slot, so the slots above
+        // keep their order. DispIds 201-221 are not used by any member above.
+
+        [DispId(201)]
+        int NumberOfRows { get; }
+
+        [DispId(202)]
+        int NumberOfCols { get; }
+
+        [DispId(203)]
+        int NumberOfNZ { get; }
+
+        [DispId(204)]
+        int NumberOfParameters { get; }
+
+        [DispId(205)]
+        int IsIPModel { get; }
+
+        [DispId(206)]
+        PRINEZOSolverStatusTyp SolverStatus { get; }
+
+        [DispId(207)]
+        PRINEZOSolutionStatusTyp SolutionStatus { get; }
+
+        [DispId(208)]
+        string LastSolverMessage { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(209)]
+        double LPObjFunctValue { get; }
+
+        [DispId(210)]
+        double IPObjFunctValue { get; }
+
+        [DispId(211)]
+        string AMPLOutputBuffer { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(212)]
+        int AMPLOutputBufferMaxSize { get; set; }
+
+        [DispId(213)]
+        string LocationOfMOPSDLL { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(214)]
+        string LocationOfAMPLEXE { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(215)]
+        string LocationOfMOPSAMPLEXE { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(216)]
+        string LocationOfMathProgDLL { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(217)]
+        string MOPSDLLVersion { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(218)]
+        int IsMPLAvailable { get; }
+
+        [DispId(219)]
+        string MPLWorkingDirectory { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(220)]
+        int MPLErrorLine { get; }
+
+        [DispId(221)]
+        string MPLErrorMessage { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 }

@@ -54,7 +54,7 @@ namespace LanroVio
         /// </summary>
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(7)]
-        public virtual extern void Sum([System.Runtime.InteropServices.InAttribute()] params object[] CoeffsAndCols);
+        public virtual extern void Sum([System.Runtime.InteropServices.InAttribute()] ref object[] CoeffsAndCols);
     }
 
     /// <summary>
@@ -88,7 +88,7 @@ namespace LanroVio
         /// </summary>
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]
-        public virtual extern void Init([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.IDispatch)] object PRINEZOModel, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Name, [System.Runtime.InteropServices.InAttribute()] params object[] Indexsets);
+        public virtual extern void Init([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.IDispatch)] object PRINEZOModel, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Name, [System.Runtime.InteropServices.InAttribute()] ref object[] Indexsets);
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(2)]
@@ -113,7 +113,7 @@ namespace LanroVio
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(6)]
-        public virtual extern void Sum([System.Runtime.InteropServices.InAttribute()] params object[] CoeffsAndCols);
+        public virtual extern void Sum([System.Runtime.InteropServices.InAttribute()] ref object[] CoeffsAndCols);
 
         /// <summary>
         /// This returns a VARIANT, so the result type depends on the COM object. Callers should

@@ -7,7 +7,7 @@ Imports System.Threading
 
 ''' <summary>
 ''' One open project: its file items, profiles, form and solver instance. Optimization runs on
-''' BckgndWPrinezo. A timer drives progress, and OptimizeAsyncFinished marks the end of each solve.
+''' BckgndWPrinezo. A timer drives progress, and OptimizationFinished marks the end of each solve.
 ''' </summary>
 Public Class CModel
     Public m_sFileNameModel As String
@@ -99,17 +99,17 @@ Public Class CModel
     ''' Slot numbers must match SetProgressValuesToZero so each parameter resets its own field.
     ''' </summary>
     Private Sub CheckProgressValues()
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(0, PrinezoModelInstance.Parameter("xnodes").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(1, PrinezoModelInstance.Parameter("xipfun").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(2, PrinezoModelInstance.Parameter("xiter").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(3, PrinezoModelInstance.Parameter("xcmgap").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(4, PrinezoModelInstance.Parameter("xzlbnd").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(5, PrinezoModelInstance.Parameter("xzubnd").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(6, PrinezoModelInstance.Parameter("xnints").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(7, PrinezoModelInstance.Parameter("xiptim").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(8, PrinezoModelInstance.Parameter("xnif").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(9, PrinezoModelInstance.Parameter("xlpfun").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(10, PrinezoModelInstance.Parameter("xlptim").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(0, PrinezoModelInstance.get_Parameter("xnodes").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(1, PrinezoModelInstance.get_Parameter("xipfun").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(2, PrinezoModelInstance.get_Parameter("xiter").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(3, PrinezoModelInstance.get_Parameter("xcmgap").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(4, PrinezoModelInstance.get_Parameter("xzlbnd").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(5, PrinezoModelInstance.get_Parameter("xzubnd").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(6, PrinezoModelInstance.get_Parameter("xnints").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(7, PrinezoModelInstance.get_Parameter("xiptim").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(8, PrinezoModelInstance.get_Parameter("xnif").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(9, PrinezoModelInstance.get_Parameter("xlpfun").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(10, PrinezoModelInstance.get_Parameter("xlptim").ToString)
     End Sub
 
     Private Sub SetProgressValuesToZero()
@@ -460,7 +460,7 @@ Public Class CModel
             'set minmax problem for all models
 
             'save current value of xminmx because of LINDO Bug: XMINMX GETS RESET WHILE SETTING XSIPTI
-            Dim xminmxVal As String = PrinezoModelInstance.Parameter("xminmx").ToString
+            Dim xminmxVal As String = PrinezoModelInstance.get_Parameter("xminmx").ToString
 
             ' Reading a profile replaces the solver parameters. xminmx is therefore read before
             ' and written back afterwards, but only for Lindo and AMPL models; other model types
@@ -472,7 +472,7 @@ Public Class CModel
             End If
             'set xminmx to saved state 
             If ModelType = eModelTypes.eiLindo Or ModelType = eModelTypes.eiAMPL Or ModelType = eModelTypes.eiAMPL Then
-                PrinezoModelInstance.Parameter("xminmx") = xminmxVal
+                PrinezoModelInstance.set_Parameter("xminmx", xminmxVal)
             End If
             xminmxVal = Nothing
         Catch exc As Exception
@@ -485,16 +485,16 @@ Public Class CModel
             m_fModelForm.CheckIfTPageExists(eFileTypes.eiSTA)
             m_fModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiSTA), True)
             m_fModelForm.SelectPrinezoTab(GetFIFromFIType(eFileTypes.eiSTA))
-            PrinezoModelInstance.Parameter("xfnlps") = GetFileNameFromTabPage(eFileTypes.eiLPS)
-            PrinezoModelInstance.Parameter("xfnips") = GetFileNameFromTabPage(eFileTypes.eiIPS)
-            PrinezoModelInstance.Parameter("xfnsta") = GetFileNameFromTabPage(eFileTypes.eiSTA)
+            PrinezoModelInstance.set_Parameter("xfnlps", GetFileNameFromTabPage(eFileTypes.eiLPS))
+            PrinezoModelInstance.set_Parameter("xfnips", GetFileNameFromTabPage(eFileTypes.eiIPS))
+            PrinezoModelInstance.set_Parameter("xfnsta", GetFileNameFromTabPage(eFileTypes.eiSTA))
             ModelForm.SelectPrinezoTab(GetFIFromFIType(eFileTypes.eiSTA))
             ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiIPS), False)
             ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiLPS), False)
         Else
-            PrinezoModelInstance.Parameter("xfnlps") = UseProfile.LPSFileName
-            PrinezoModelInstance.Parameter("xfnips") = UseProfile.IPSFileName
-            PrinezoModelInstance.Parameter("xfnsta") = UseProfile.STAFileName
+            PrinezoModelInstance.set_Parameter("xfnlps", UseProfile.LPSFileName)
+            PrinezoModelInstance.set_Parameter("xfnips", UseProfile.IPSFileName)
+            PrinezoModelInstance.set_Parameter("xfnsta", UseProfile.STAFileName)
         End If
 
         ' IP models take their limit from xmxmin and LP models from xmxtlp. The chosen value also
@@ -502,12 +502,12 @@ Public Class CModel
         IsIPModel = CBool(PrinezoModelInstance.IsIPModel)
         UseProfile.IsIPModel = IsIPModel
         If IsIPModel Then
-            iTMax = CInt(PrinezoModelInstance.Parameter("xmxmin"))
+            iTMax = CInt(PrinezoModelInstance.get_Parameter("xmxmin"))
         Else
             ' Values above 1920000 are replaced by a fixed 32000, so the CInt below only converts
             ' values up to 1920000.
-            If Math.Truncate(CDbl(PrinezoModelInstance.Parameter("xmxtlp"))) <= 1920000 Then
-                iTMax = CInt(PrinezoModelInstance.Parameter("xmxtlp"))
+            If Math.Truncate(CDbl(PrinezoModelInstance.get_Parameter("xmxtlp"))) <= 1920000 Then
+                iTMax = CInt(PrinezoModelInstance.get_Parameter("xmxtlp"))
             Else
                 iTMax = 32000
             End If
@@ -520,7 +520,7 @@ Public Class CModel
         End If
 
         ModelForm.SetAllowClose(True)
-        If PrinezoModelInstance.Parameter("xminmx").ToString = "min" Then
+        If PrinezoModelInstance.get_Parameter("xminmx").ToString = "min" Then
             OutputWriteLn("Starting minimization ...")
         Else
             OutputWriteLn("Starting maximization ...")
@@ -558,7 +558,7 @@ Public Class CModel
     ''' The last step clears m_bWaitForOptFinished, which releases the worker waiting in
     ''' WaitToFinishOptimization.
     ''' </summary>
-    Public Sub OptimizationFinished_PrinezoModelInstance() Handles PrinezoModelInstance.OptimizeAsyncFinished
+    Public Sub OptimizationFinished_PrinezoModelInstance() Handles PrinezoModelInstance.OptimizationFinished
         TimerProgress.Enabled = False
         OutputWriteLn("Solver status: " & CStr(PrinezoModelInstance.SolverStatus.ToString))
         OutputWriteLn("Solution status: " & CStr(PrinezoModelInstance.SolutionStatus.ToString))
@@ -566,36 +566,36 @@ Public Class CModel
             OutputWriteLn("Last solver message: " & PrinezoModelInstance.LastSolverMessage)
         End If
         Select Case PrinezoModelInstance.SolutionStatus
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_OPTIMAL
+            Case LanroVio.PRINEZOSolutionStatusTyp.LPOptimalSolution
                 OutputWriteLn("Optimal LP solution found!")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_INTEGER_OPTIMAL
+            Case LanroVio.PRINEZOSolutionStatusTyp.IPOptimalSolution
                 OutputWriteLn("Optimal IP solution found!")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_INFEASIBLE
+            Case LanroVio.PRINEZOSolutionStatusTyp.LPInfeasible
                 OutputWriteLn("Model is LP infeasible.")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_UNBOUNDED
+            Case LanroVio.PRINEZOSolutionStatusTyp.LPUnbounded
                 OutputWriteLn("Model is unbounded.")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_PRIMAL_FEASIBLE
+            Case LanroVio.PRINEZOSolutionStatusTyp.LPOnlyPrimalFeasible
                 OutputWriteLn("Model is only primal feasible.")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_DUAL_FEASIBLE
+            Case LanroVio.PRINEZOSolutionStatusTyp.LPOnlyDualFeasible
                 OutputWriteLn("Model is only dual feasible.")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_INTEGER_FEASIBLE
+            Case LanroVio.PRINEZOSolutionStatusTyp.IPSubOptimalSolution
                 OutputWriteLn("Only suboptimal IP solution found.")
-            Case LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_NO_INTEGER_SOLUTION
+            Case LanroVio.PRINEZOSolutionStatusTyp.IPNoSolution
                 OutputWriteLn("No IP solution found.")
         End Select
 
         Select Case PrinezoModelInstance.SolverStatus
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_INPUT_ERROR, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_INPUT_ERROR
+            Case LanroVio.PRINEZOSolverStatusTyp.LPInputError, LanroVio.PRINEZOSolverStatusTyp.IPInputError
                 OutputWriteLn("Critical: Solver input error occured.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_OUTPUT_ERROR, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_OUTPUT_ERROR
+            Case LanroVio.PRINEZOSolverStatusTyp.LPOutputError, LanroVio.PRINEZOSolverStatusTyp.IPOutputError
                 OutputWriteLn("Critical: Solver output error occured.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_NUMERIC_ERROR, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_NUMERIC_ERROR
+            Case LanroVio.PRINEZOSolverStatusTyp.LPNumericError, LanroVio.PRINEZOSolverStatusTyp.IPNumericError
                 OutputWriteLn("Critical: Numeric error in solver.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_INTERNAL_ERROR, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_INTERNAL_ERROR
+            Case LanroVio.PRINEZOSolverStatusTyp.LPInternalSystemError, LanroVio.PRINEZOSolverStatusTyp.IPInternalSystemError
                 OutputWriteLn("Critical: Internal sytem error in solver.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_UNSPECIFIED_ERROR, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_UNSPECIFIED_ERROR
+            Case LanroVio.PRINEZOSolverStatusTyp.LPGeneralError, LanroVio.PRINEZOSolverStatusTyp.IPGeneralError
                 OutputWriteLn("Critical: Unspecified solver error.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_COL_LIMIT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_ROW_LIMIT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_NZ_LIMIT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_NONL_LIMIT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_USER_LIMIT_REACHED
+            Case LanroVio.PRINEZOSolverStatusTyp.LPxmiterReached, LanroVio.PRINEZOSolverStatusTyp.LPxmitipReached, LanroVio.PRINEZOSolverStatusTyp.LPxmxnenExceeded, LanroVio.PRINEZOSolverStatusTyp.LPxmxdskExceeded, LanroVio.PRINEZOSolverStatusTyp.LPxmxtlpReached, LanroVio.PRINEZOSolverStatusTyp.LPOtherResourceLimitReached
                 ' IndexOf(...) = 0 means the solver message starts with this text. The column or
                 ' row count must also reach the stated number before the student-version note is
                 ' shown.
@@ -606,13 +606,13 @@ Public Class CModel
                 Else
                     OutputWriteLn("LP ressource limit reached.")
                 End If
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_NODE_LIMIT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_IP_DIR_LMT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_IP_IND_LMT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_IP_GAP_LMT_REACHED, LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_IP_COBND_LMT_REACHED
+            Case LanroVio.PRINEZOSolverStatusTyp.IPxmxnodReached, LanroVio.PRINEZOSolverStatusTyp.IPxmxminReached, LanroVio.PRINEZOSolverStatusTyp.IPxmxdskExceeded, LanroVio.PRINEZOSolverStatusTyp.IPNodesBufferTooSmall, LanroVio.PRINEZOSolverStatusTyp.IPOtherResourceLimitReached
                 OutputWriteLn("IP ressource limit reached.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_ITR_LMT_REACHED_LP
+            Case LanroVio.PRINEZOSolverStatusTyp.LPxfriteReached
                 OutputWriteLn("Break in LP after number of iterations specified in 'xfrite'.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SEV_ITR_LMT_REACHED_IP
+            Case LanroVio.PRINEZOSolverStatusTyp.IPxfrndsReached
                 OutputWriteLn("Break in IP after number of nodes specified in 'xfrnds'.")
-            Case LanroVio.PRINEZOSolverStatusTyp.PRINEZO_SV_USER_LIMIT_REACHED
+            Case LanroVio.PRINEZOSolverStatusTyp.LPxmxtlpReached
         End Select
 
         ModelForm.SetLabelText("Writing solution file...", ModelForm.LabelCurrOp, Color.Black)
@@ -649,13 +649,13 @@ Public Class CModel
             ModelForm.SetLabelText("Preparing next profile...", ModelForm.LabelCurrOp, Color.Black)
             ' A non-default profile keeps its results as custom parameters. The IP values are
             ' recorded only for IP models.
-            m_CurrProfileInUse.CustomParameters.AddCustomParam("xlptim", PrinezoModelInstance.Parameter("xlptim").ToString, False)
-            m_CurrProfileInUse.CustomParameters.AddCustomParam("xlpfun", PrinezoModelInstance.Parameter("xlpfun").ToString, False)
+            m_CurrProfileInUse.CustomParameters.AddCustomParam("xlptim", PrinezoModelInstance.get_Parameter("xlptim").ToString, False)
+            m_CurrProfileInUse.CustomParameters.AddCustomParam("xlpfun", PrinezoModelInstance.get_Parameter("xlpfun").ToString, False)
             If m_CurrProfileInUse.IsIPModel Then
-                m_CurrProfileInUse.CustomParameters.AddCustomParam("xnints", PrinezoModelInstance.Parameter("xnints").ToString, False)
-                m_CurrProfileInUse.CustomParameters.AddCustomParam("xsipti", PrinezoModelInstance.Parameter("xsipti").ToString, False)
-                m_CurrProfileInUse.CustomParameters.AddCustomParam("xipfun", PrinezoModelInstance.Parameter("xipfun").ToString, False)
-                m_CurrProfileInUse.CustomParameters.AddCustomParam("xctime", PrinezoModelInstance.Parameter("xctime").ToString, False)
+                m_CurrProfileInUse.CustomParameters.AddCustomParam("xnints", PrinezoModelInstance.get_Parameter("xnints").ToString, False)
+                m_CurrProfileInUse.CustomParameters.AddCustomParam("xsipti", PrinezoModelInstance.get_Parameter("xsipti").ToString, False)
+                m_CurrProfileInUse.CustomParameters.AddCustomParam("xipfun", PrinezoModelInstance.get_Parameter("xipfun").ToString, False)
+                m_CurrProfileInUse.CustomParameters.AddCustomParam("xctime", PrinezoModelInstance.get_Parameter("xctime").ToString, False)
             End If
             ' An aborted run leaves the profile marked as not optimized.
             m_CurrProfileInUse.HadBeenOptimizedWithMe = Not m_bDoAbortOperation
@@ -766,9 +766,9 @@ Public Class CModel
             Exit Sub
         End Try
         Try
-            PrinezoModelInstance.Parameter("xfnlps") = GetFileNameFromTabPage(eFileTypes.eiLPS)
-            PrinezoModelInstance.Parameter("xfnips") = GetFileNameFromTabPage(eFileTypes.eiIPS)
-            PrinezoModelInstance.Parameter("xfnsta") = GetFileNameFromTabPage(eFileTypes.eiSTA)
+            PrinezoModelInstance.set_Parameter("xfnlps", GetFileNameFromTabPage(eFileTypes.eiLPS))
+            PrinezoModelInstance.set_Parameter("xfnips", GetFileNameFromTabPage(eFileTypes.eiIPS))
+            PrinezoModelInstance.set_Parameter("xfnsta", GetFileNameFromTabPage(eFileTypes.eiSTA))
             EnablePrinezoSyntaxEditEvents(False)
             OutputWriteLn("Handing over control to AMPL. Output goes to solution summary window.")
             PrinezoModelInstance.ExecuteAMPLModel(GetFileNameFromTabPage(eFileTypes.eiAMPLMod))
@@ -1497,7 +1497,7 @@ Public Class CModel
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-us") 'needed in norwegian version of windows, problems with ; and , as number separator
         ' ColName indices run from 1 to NumberOfCols.
         For iColIdx = 1 To BckGrndPrinezoModel.NumberOfCols
-            iMaxNameLength = Math.Max(iMaxNameLength, BckGrndPrinezoModel.ColName(iColIdx).Length)
+            iMaxNameLength = Math.Max(iMaxNameLength, BckGrndPrinezoModel.get_ColName(iColIdx).Length)
         Next
         ' The name column width is kept between 6 and 48. A longest name of 60 characters gives 48
         ' and truncates names; a longest name of 3 gives 6.
@@ -1525,7 +1525,7 @@ Public Class CModel
             End If
             ' For infeasible, unbounded or no solution, only the title and status lines are
             ' written.
-            If BckGrndPrinezoModel.SolutionStatus = LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_INFEASIBLE Or BckGrndPrinezoModel.SolutionStatus = LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_UNBOUNDED Or BckGrndPrinezoModel.SolutionStatus = LanroVio.PRINEZOSolutionStatusTyp.PRINEZO_SS_NONE Then
+            If BckGrndPrinezoModel.SolutionStatus = LanroVio.PRINEZOSolutionStatusTyp.LPInfeasible Or BckGrndPrinezoModel.SolutionStatus = LanroVio.PRINEZOSolutionStatusTyp.LPUnbounded Or BckGrndPrinezoModel.SolutionStatus = LanroVio.PRINEZOSolutionStatusTyp.UndefinedSolutionStatus Then
                 swSSum.Close()
                 Return True
             End If
@@ -1547,12 +1547,12 @@ Public Class CModel
                 If iColIdx Mod 10 = 0 Then
                     swSSum.WriteLine()
                 End If
-                sTmp = BckGrndPrinezoModel.ColName(iColIdx)
+                sTmp = BckGrndPrinezoModel.get_ColName(iColIdx)
                 If sTmp.Length > iMaxNameLength Then
                     sTmp = sTmp.Substring(0, iMaxNameLength)
                 End If
-                dLPSolution = BckGrndPrinezoModel.ColLPSol(iColIdx)
-                dIPSolution = BckGrndPrinezoModel.ColIPSol(iColIdx)
+                dLPSolution = BckGrndPrinezoModel.get_ColLPSol(iColIdx)
+                dIPSolution = BckGrndPrinezoModel.get_ColIPSol(iColIdx)
 
                 swSSum.WriteLine(sFormatString, iColIdx.ToString, sTmp, dLPSolution.ToString, dIPSolution.ToString)
             Next iColIdx

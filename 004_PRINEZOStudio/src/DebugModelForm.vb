@@ -126,28 +126,28 @@ Public Class DebugModelForm
         ' Resolution stops at the first name or index that does not exist. Fields after it keep
         ' their converted but unresolved values.
         Try
-            m_oStartCol = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).ColIndex(m_oStartCol)
+            m_oStartCol = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_ColIndex(m_oStartCol)
         Catch ex As Exception
             MsgBox("Column " & m_oStartCol.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
         End Try
 
         Try
-            m_oEndCol = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).ColIndex(m_oEndCol)
+            m_oEndCol = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_ColIndex(m_oEndCol)
         Catch ex As Exception
             MsgBox("Column " & m_oEndCol.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
         End Try
 
         Try
-            m_oStartRow = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).RowIndex(m_oStartRow)
+            m_oStartRow = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_RowIndex(m_oStartRow)
         Catch ex As Exception
             MsgBox("Row " & m_oStartRow.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
         End Try
 
         Try
-            m_oEndRow = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).RowIndex(m_oEndRow)
+            m_oEndRow = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_RowIndex(m_oEndRow)
         Catch ex As Exception
             MsgBox("Row " & m_oEndRow.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False

@@ -337,7 +337,6 @@ Partial Public Class MainForm
     End Sub
 
     'PRINEZO
-    Delegate Sub EnableHMOPSButtons(ByVal DoEnable As Boolean)
     Public Sub EnablePRINEZOButtons(ByVal DoEnable As Boolean)
         ' May be called from a worker thread. Invoke marshals the call to the UI thread and blocks
         ' until it runs; Return keeps the body from running a second time on the calling thread.
@@ -390,32 +389,32 @@ Partial Public Class MainForm
         If Not ModelIsActive() Then Exit Sub
         ' The last argument selects conversion (False) or variable renaming (True); both go
         ' through ConvertTo.
-        ConvertTo(eFileTypes.eiLindo, LanroVio.PRINEZOFileFormatType.mofLINDO, False)
+        ConvertTo(eFileTypes.eiLindo, LanroVio.PRINEZOFileFormatType.Lindo, False)
     End Sub
 
     Private Sub ToolsConvertModelToMPS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIConvertModelToMPS.Click
         If Not ModelIsActive() Then Exit Sub
-        ConvertTo(eFileTypes.eiMPS, LanroVio.PRINEZOFileFormatType.mofMPS, False)
+        ConvertTo(eFileTypes.eiMPS, LanroVio.PRINEZOFileFormatType.MPS, False)
     End Sub
 
     Private Sub ToolsConvertModelToTriplet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIConvertModelToTriplet.Click
         If Not ModelIsActive() Then Exit Sub
-        ConvertTo(eFileTypes.eiTriplet, LanroVio.PRINEZOFileFormatType.mofTRIPLET, False)
+        ConvertTo(eFileTypes.eiTriplet, LanroVio.PRINEZOFileFormatType.Triplet, False)
     End Sub
 
     Private Sub ToolsRenameVariablesLindo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIRenameVariablesLindo.Click
         If Not ModelIsActive() Then Exit Sub
-        ConvertTo(eFileTypes.eiLindo, LanroVio.PRINEZOFileFormatType.mofLINDO, True)
+        ConvertTo(eFileTypes.eiLindo, LanroVio.PRINEZOFileFormatType.Lindo, True)
     End Sub
 
     Private Sub ToolsRenameVariablesMPS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIRenameVariablesMPS.Click
         If Not ModelIsActive() Then Exit Sub
-        ConvertTo(eFileTypes.eiMPS, LanroVio.PRINEZOFileFormatType.mofMPS, True)
+        ConvertTo(eFileTypes.eiMPS, LanroVio.PRINEZOFileFormatType.MPS, True)
     End Sub
 
     Private Sub ToolsRenameVariablesTriplet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIRenameVariablesTriplet.Click
         If Not ModelIsActive() Then Exit Sub
-        ConvertTo(eFileTypes.eiTriplet, LanroVio.PRINEZOFileFormatType.mofTRIPLET, True)
+        ConvertTo(eFileTypes.eiTriplet, LanroVio.PRINEZOFileFormatType.Triplet, True)
     End Sub
 
     Private Sub ToolsWriteDebugModel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIWriteDebugModel.Click

@@ -560,8 +560,8 @@ Partial Public Class MainForm
 
     Private Sub MIFile_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIFile.Popup
         'Ensure that the "Open MPL Model" Menuitem is only visible if MathProgDLL is present
-        MIOpenFileMPL.Visible = IsMPLRegistered()
-        MINewModelMPL.Visible = IsMPLRegistered()
+        MIOpenFileMPL.Visible = IsMPLRegistered
+        MINewModelMPL.Visible = IsMPLRegistered
     End Sub
 
     Public Function ProjectOpened(ByVal CheckIfModelOpened As String) As Boolean

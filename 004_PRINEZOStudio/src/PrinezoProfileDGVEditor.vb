@@ -632,8 +632,8 @@ Public Class PrinezoProfileDGVEditor
             ' Only the value passed to the reader has commas turned into dots. The custom
             ' parameter keeps the text as entered. The reader keeps values between iterations,
             ' but each profile sets the same parameter names, so nothing carries over.
-            PrinezoParamReader.Parameter(ProfilesMatrix(iRow, 0).ToString) = _
-              ProfilesMatrix(iRow, iCol).ToString.Replace(",", ".")
+            PrinezoParamReader.set_Parameter(ProfilesMatrix(iRow, 0).ToString, _
+              ProfilesMatrix(iRow, iCol).ToString.Replace(",", "."))
             TempProfile.CustomParameters.AddCustomParam(ProfilesMatrix(iRow, 0).ToString, _
               ProfilesMatrix(iRow, iCol).ToString, True)
           Next
@@ -641,13 +641,13 @@ Public Class PrinezoProfileDGVEditor
           TempProfile.CustomParameters.AddCustomParam("xmxmin", "120", False)
           TempProfile.CustomParameters.AddCustomParam("xmxtlp", "120", False)
           If TestParamsTabOwner.PanelMinMax.Visible Then _
-          PrinezoParamReader.Parameter("xminmx") = TestParamsTabOwner.CbBoxMinOrMax.SelectedItem.ToString.Substring(0, 3).ToLower
+          PrinezoParamReader.set_Parameter("xminmx", TestParamsTabOwner.CbBoxMinOrMax.SelectedItem.ToString.Substring(0, 3).ToLower)
           If (TestParamsTabOwner.TextBoxXMXMIN.Text.Trim <> "") Then
-            PrinezoParamReader.Parameter("xmxmin") = TestParamsTabOwner.TextBoxXMXMIN.Text
+            PrinezoParamReader.set_Parameter("xmxmin", TestParamsTabOwner.TextBoxXMXMIN.Text)
             TempProfile.CustomParameters("xmxmin").ParamValue = TestParamsTabOwner.TextBoxXMXMIN.Text
           End If
           If (TestParamsTabOwner.TextBoxXMXTLP.Text.Trim <> "") Then
-            PrinezoParamReader.Parameter("xmxtlp") = TestParamsTabOwner.TextBoxXMXTLP.Text
+            PrinezoParamReader.set_Parameter("xmxtlp", TestParamsTabOwner.TextBoxXMXTLP.Text)
             TempProfile.CustomParameters("xmxtlp").ParamValue = TestParamsTabOwner.TextBoxXMXTLP.Text
           End If
 

@@ -86,7 +86,7 @@ Public Class TestParamsTabPage
 
     Private Sub TextBoxXMXMIN_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxXMXMIN.Leave
         Try
-            Helper.axPRINEZO.Parameter("xmxmin") = Me.TextBoxXMXMIN.Text
+            Helper.axPRINEZO.set_Parameter("xmxmin", Me.TextBoxXMXMIN.Text)
         Catch ex As System.Exception
             MsgBox("Invalid value passed for XMXMIN to PRINEZO! Message:" & ex.Message, MsgBoxStyle.Exclamation)
             Me.TextBoxXMXMIN.Text = "120"
@@ -94,7 +94,7 @@ Public Class TestParamsTabPage
     End Sub
     Private Sub TextBoxXMXTLP_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxXMXTLP.Leave
         Try
-            Helper.axPRINEZO.Parameter("xmxtlp") = Me.TextBoxXMXTLP.Text
+            Helper.axPRINEZO.set_Parameter("xmxtlp", Me.TextBoxXMXTLP.Text)
         Catch ex As System.Exception
             MsgBox("Invalid value passed for XMXTLP to PRINEZO! Message:" & ex.Message, MsgBoxStyle.Exclamation)
             Me.TextBoxXMXTLP.Text = "120"
