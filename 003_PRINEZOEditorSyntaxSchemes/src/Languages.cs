@@ -47,6 +47,8 @@ namespace PRINEZOEditor.Syntax.Schemes
         Xml,
         /// <summary>Language is Xml with scripts (<![CDATA[ <script /> ]]>)</summary>
         XmlScripts,
+        /// <summary>Language is MPS (Mathematical Programming System model files)</summary>
+        MPS,
         /// <summary>Определяется при использовании нестандартной схемы</summary>
         Custom,
     }

@@ -86,7 +86,7 @@ Partial Public Class MainForm
         NewModel(eModelTypes.eiAMPL)
     End Sub
 
-    Protected Sub NewModelMPL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MINewModelAMPL.Click, MICNewModelMPL.Click
+    Protected Sub NewModelMPL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MICNewModelMPL.Click
         NewModel(eModelTypes.eiMPL)
     End Sub
 
@@ -132,7 +132,7 @@ Partial Public Class MainForm
     Protected Sub OpenLindo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MIOpenFileLindo.Click, MICOpenLindo.Click
         OpenFile(eFileTypes.eiLindo, "", True)
     End Sub
-    Protected Sub OpenMPL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MIOpenFileLindo.Click, MICOpenMPL.Click
+    Protected Sub OpenMPL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MICOpenMPL.Click
         OpenFile(eFileTypes.eiMPL, "", True)
     End Sub
 

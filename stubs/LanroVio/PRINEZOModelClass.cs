@@ -1,5 +1,7 @@
 // STAND-IN for the engine's COM coclass LanroVio.PRINEZOModelClass (Interop.LanroVio.7.cs in 002).
 // No COM here: this managed class implements 002's interfaces and does the engine's work itself.
+// This file: the members the studio never calls (NotSupportedException); the rest is in
+// Engine.cs (reading, converting, parameters, results) and Solver.cs (solving).
 namespace LanroVio
 {
     using System;
@@ -9,7 +11,6 @@ namespace LanroVio
     {
         public PRINEZOModelClass() { }
 
-        public event _IMOPSModelEvents_OptimizationFinishedEventHandler OptimizationFinished;
 
         // ---- members the studio does not call -------------------------------------------------
         public virtual void Test() { throw new NotSupportedException(); }

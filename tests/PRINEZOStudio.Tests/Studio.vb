@@ -1,0 +1,69 @@
+Imports System.Threading
+Imports Microsoft.Win32
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the studio once, through its application's own start-up (My.MyApplication.Main), on a
+''' UI thread of its own. Tests hand their steps to that thread and wait for what the studio shows.
+''' </summary>
+Friend Module Studio
+    Private m_UIThread As Thread
+
+    ''' <summary>The main window, started on first use.</summary>
+    Public ReadOnly Property Main() As PRINEZOStudio.MainForm
+        Get
+            If m_UIThread Is Nothing Then Start()
+            Return PRINEZOStudio.Helper.fMainForm
+        End Get
+    End Property
+
+    Private Sub Start()
+        ' The studio keeps its settings in the registry: the tests use a registry of their own
+        ' (Mono's emulation reads its folder from MONO_REGISTRY_PATH), new for each run.
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", NewFolder())
+        ' Windows provides the user's documents folder; Mono's registry has to be given it.
+        Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders").SetValue("Personal", Path.GetTempPath)
+        m_UIThread = New Thread(Sub() PRINEZOStudio.My.MyApplication.Main(New String() {}))
+        m_UIThread.SetApartmentState(ApartmentState.STA)
+        m_UIThread.IsBackground = True
+        m_UIThread.Start()
+        Dim t As DateTime = Now.AddSeconds(60)
+        Do Until PRINEZOStudio.Helper.fMainForm IsNot Nothing AndAlso PRINEZOStudio.Helper.fMainForm.IsHandleCreated
+            If Now > t Then Throw New TimeoutException("The studio did not start.")
+            Thread.Sleep(100)
+        Loop
+        ' The command line is read last in MainForm_Load.
+        WaitFor(Function() Main.Visible AndAlso Main.m_sCmdLineFileName IsNot Nothing)
+    End Sub
+
+    ''' <summary>Runs a step on the studio's UI thread.</summary>
+    Public Sub UI(ByVal a As Action)
+        Main.Invoke(a)
+    End Sub
+
+    Public Function UI(Of T)(ByVal f As Func(Of T)) As T
+        Return DirectCast(Main.Invoke(f), T)
+    End Function
+
+    ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
+    Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
+        Dim t As DateTime = Now.AddSeconds(Seconds)
+        Do Until UI(Condition)
+            If Now > t Then Throw New TimeoutException("Timed out; output was:" & vbLf & Output())
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>The text of the output window.</summary>
+    Public Function Output() As String
+        Return UI(Function() Main.PrinezoSyntaxEditOutput.Text)
+    End Function
+
+    ''' <summary>A new empty folder for a test's files.</summary>
+    Public Function NewFolder() As String
+        Dim s As String = Path.Combine(Path.GetTempPath, "prinezo-test-" & Guid.NewGuid.ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(s)
+        Return s
+    End Function
+End Module
