@@ -1090,9 +1090,13 @@ CFilItemFound:
         Dim ActMTCtrl As PrinezoTabControl = Me.ActivePrinezoTabCtrl()
 
         If ActMTCtrl.SelectedTab IsNot Nothing Then
-            ' Keeps the main form's MIParamTest item in step with the closed test page.
-            If ActMTCtrl.SelectedTab.GetType Is GetType(TestParamsTabPage) Then Helper.fMainForm.MIParamTest.Checked = False
-            ActMTCtrl.TabPages.Remove(ActMTCtrl.SelectedTab)
+            ' The test page is hidden through its property, so the page and the main form's
+            ' MIParamTest item both know it is closed and the menu shows it again.
+            If ActMTCtrl.SelectedTab.GetType Is GetType(TestParamsTabPage) Then
+                ViewParamTestingTab = False
+            Else
+                ActMTCtrl.TabPages.Remove(ActMTCtrl.SelectedTab)
+            End If
         End If
 
     End Sub

@@ -73,9 +73,9 @@ Partial Public Class ParamReportTabPage
                     DGVParamReport.Item(Me.colStatistics.Index, Me.DGVParamReport.Rows.Count - 1).Value = "Statistics"
                     DGVParamReport.Item(Me.colLPSol.Index, Me.DGVParamReport.Rows.Count - 1).Value = "LP Solution"
                     DGVParamReport.Item(Me.colLPFuncVal.Index, Me.DGVParamReport.Rows.Count - 1).Value = cCurrProfile.CustomParameters("xlpfun").ParamValue.ToString.Replace(".", ",")
-                    ' Periods become commas before CDbl, which parses with the current culture.
-                    ' The result is rounded to three decimals.
-                    DGVParamReport.Item(Me.colLPTime.Index, Me.DGVParamReport.Rows.Count - 1).Value = Math.Round(CDbl(cCurrProfile.CustomParameters("xlptim").ParamValue.ToString.Replace(".", ",")), 3).ToString
+                    ' The value was written with the current culture, and CDbl reads it back with
+                    ' it. The result is rounded to three decimals.
+                    DGVParamReport.Item(Me.colLPTime.Index, Me.DGVParamReport.Rows.Count - 1).Value = Math.Round(CDbl(cCurrProfile.CustomParameters("xlptim").ParamValue.ToString), 3).ToString
                     DGVParamReport.Item(Me.colSummaries.Index, Me.DGVParamReport.Rows.Count - 1).Value = "Sol. Summary"
                     If cCurrProfile.IsIPModel = True Then
                         ' IP columns start hidden and are shown once any optimized profile is an
@@ -89,9 +89,9 @@ Partial Public Class ParamReportTabPage
                         DGVParamReport.Item(Me.colIPSol.Index, Me.DGVParamReport.Rows.Count - 1).Tag = cCurrProfile.IPSFileName
                         DGVParamReport.Item(Me.colIPSol.Index, Me.DGVParamReport.Rows.Count - 1).Value = "IP Solution"
                         DGVParamReport.Item(Me.colIPFuncVal.Index, Me.DGVParamReport.Rows.Count - 1).Value = cCurrProfile.CustomParameters("xipfun").ParamValue.ToString.Replace(".", ",")
-                        DGVParamReport.Item(Me.colIPTime.Index, Me.DGVParamReport.Rows.Count - 1).Value = Math.Round(CDbl(cCurrProfile.CustomParameters("xsipti").ParamValue.ToString.Replace(".", ",")), 3).ToString
+                        DGVParamReport.Item(Me.colIPTime.Index, Me.DGVParamReport.Rows.Count - 1).Value = Math.Round(CDbl(cCurrProfile.CustomParameters("xsipti").ParamValue.ToString), 3).ToString
                         DGVParamReport.Item(Me.colIPSolCount.Index, Me.DGVParamReport.Rows.Count - 1).Value = cCurrProfile.CustomParameters("xnints").ParamValue.ToString
-                        DGVParamReport.Item(Me.colTotalTime.Index, Me.DGVParamReport.Rows.Count - 1).Value = Math.Round(CDbl(cCurrProfile.CustomParameters("xctime").ParamValue.ToString.Replace(".", ",")), 3).ToString
+                        DGVParamReport.Item(Me.colTotalTime.Index, Me.DGVParamReport.Rows.Count - 1).Value = Math.Round(CDbl(cCurrProfile.CustomParameters("xctime").ParamValue.ToString), 3).ToString
                     End If
                 End If
 

@@ -115,6 +115,12 @@ Public Class PrinezoProfileDGVEditor
     colParameterID.Name = "colParameterID"
     '
     FillColumnComboBoxes()
+    ' Mono's grid drops its first edit when it creates the BindingContext on demand, and keeps the
+    ' grid's own new row apart until the edit ends: so the grid gets its BindingContext here and
+    ' adds its empty rows itself.
+    Me.BindingContext = New BindingContext
+    Me.AllowUserToAddRows = False
+    AddRow()
     Me.ResumeLayout(False)
   End Sub
 
@@ -625,6 +631,8 @@ Public Class PrinezoProfileDGVEditor
     Dim TempProfile As CPrinezoProfile
     If ProfilesMatrix.Length > 0 Then
       Try
+        ' Each run starts from the engine's defaults, so values of an earlier run do not carry over.
+        PrinezoParamReader.ResetParameters()
         ' the first column has the name of the params, so start from the col idx 1
         For iCol = 1 To ProfilesMatrix.GetUpperBound(1)
           TempProfile = New CPrinezoProfile(sPath, "Profile_" & CStr(iCol), iCol)
@@ -651,7 +659,7 @@ Public Class PrinezoProfileDGVEditor
             TempProfile.CustomParameters("xmxtlp").ParamValue = TestParamsTabOwner.TextBoxXMXTLP.Text
           End If
 
-          PrinezoParamReader.WriteProfile(sPath & "\profile_" & CStr(iCol) & ".pro")
+          PrinezoParamReader.WriteProfile(TempProfile.PROFileName)
           ' save the parameters in the colln
           colProfiles.Add(TempProfile, TempProfile.NameOfProfile)
         Next
@@ -754,6 +762,7 @@ Public Class PrinezoProfileDGVEditor
           UpdateValuesInRow(CurrCellRowIndex, True)
           DeleteEmptyColumns()
           SetCtrlValues(TmpPRINEZOParameter)
+          If CurrCellRowIndex = RowCount - 1 Then AddRow()
         End If
       End If
     End If

@@ -52,6 +52,8 @@ namespace LanroVio
         static void Add(string n, ParamType t, object def, object min, object max, int cat, int ctrl, string d, object[] opts)
         {
             ParamDef p = new ParamDef { Id = Defs.Count + 1, Name = n, Type = t, Default = def, Min = min, Max = max, Category = cat, Control = ctrl, Description = d };
+            // A check box has two options, off and on: the studio's grid offers as many value columns as options.
+            if (ctrl == 2 && opts.Length == 0) opts = new object[] { 0, "off", 1, "on" };
             List<KeyValuePair<int, string>> o = new List<KeyValuePair<int, string>>();
             for (int k = 0; k + 1 < opts.Length; k += 2) o.Add(new KeyValuePair<int, string>((int)opts[k], (string)opts[k + 1]));
             p.Options = o.ToArray();
