@@ -140,9 +140,9 @@ Public Class CFileItem
         Dim sDraggedFileName As String = ""
 
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
-            If e.Data.GetData("FileNameW").Length = 1 _
-                And e.Data.GetData("FileNameW").GetValue(0).GetType Is System.Type.GetType("System.String") Then
-                sDraggedFileName = e.Data.GetData("FileNameW").GetValue(0)
+            If e.Data.GetData(DataFormats.FileDrop).Length = 1 _
+                And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String") Then
+                sDraggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
 
             If Helper.IsFileExtensionValid(sDraggedFileName) Then
@@ -158,7 +158,7 @@ Public Class CFileItem
 
         ' The first name is read without checks, relying on the drag handler having refused
         ' anything else.
-        sDraggedFileName = e.Data.GetData("FileNameW").GetValue(0)
+        sDraggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
         Me.fModelForm.Activate()
         Helper.fMainForm.OpenFileOrNewModel(sDraggedFileName)
     End Sub
@@ -540,6 +540,7 @@ Public Class CFileItem
             iAnswer = MsgBox("File " & Me.sFileName & " had been changed out of its project or from another application. Would you like to reload it?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
             If iAnswer = MsgBoxResult.Yes Then
                 Me.LoadFile(False)
+                Me.bIsDirty = False
             End If
         End If
     End Sub

@@ -150,9 +150,9 @@ Public Class DebugFileForm
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
             ' Only a drag of exactly one string file name is considered. With several files,
             ' draggedFileName stays empty.
-            If ((e.Data.GetData("FileNameW").Length = 1) And _
-                (e.Data.GetData("FileNameW").GetValue(0).GetType Is System.Type.GetType("System.String"))) Then
-                draggedFileName = e.Data.GetData("FileNameW").GetValue(0)
+            If ((e.Data.GetData(DataFormats.FileDrop).Length = 1) And _
+                (e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String"))) Then
+                draggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
 
             If PRINEZOStudio.Helper.IsFileExtensionValid(draggedFileName) Then
@@ -167,7 +167,7 @@ Public Class DebugFileForm
 
         ' DragDrop only fires after DragOver set a Copy effect, so a single valid file name can be
         ' assumed here.
-        Dim fileToOpen As String = e.Data.GetData("FileNameW").GetValue(0)
+        Dim fileToOpen As String = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
 
         fMainForm.OpenFileOrNewModel(fileToOpen)
     End Sub

@@ -464,7 +464,7 @@ Partial Public Class MainForm
         ' Only a copy drop of exactly one file name with a valid extension is accepted.
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
             Dim sNames As Array
-            sNames = e.Data.GetData("FileNameW")
+            sNames = e.Data.GetData(DataFormats.FileDrop)
             If sNames.Length = 1 And sNames.GetValue(0).GetType Is GetType(String) Then
                 sFileName = sNames(0)
                 Return IsFileExtensionValid(sFileName)
@@ -541,7 +541,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub dckPanel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub dckPanel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PanelMain.DragDrop
         Dim s As String = ""
 
         If GetDDFilename(s, e) Then
@@ -549,7 +549,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub dckPanel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub dckPanel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PanelMain.DragEnter
         Dim s As String = ""
         If GetDDFilename(s, e) Then
             e.Effect = DragDropEffects.Copy
@@ -638,7 +638,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub PrinezoSyntaxEditOutput_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PrinezoSyntaxEditOutput.DragDrop
-        Dim data As Object = e.Data.GetData("FileNameW")
+        Dim data As Object = e.Data.GetData(DataFormats.FileDrop)
         ' Only the first dropped file name is opened.
         Dim sFileName As String = data.GetValue(0)
         Helper.fMainForm.OpenFileOrNewModel(sFileName)

@@ -805,6 +805,7 @@ Partial Public Class MainForm
            '
            'PanelMain
            '
+           Me.PanelMain.AllowDrop = True
            Me.PanelMain.BackColor = System.Drawing.SystemColors.AppWorkspace
            Me.PanelMain.Controls.Add(Me.dcOutput)
            Me.PanelMain.Dock = System.Windows.Forms.DockStyle.Fill

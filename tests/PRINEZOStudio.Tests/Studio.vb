@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Threading
 Imports Microsoft.Win32
 
@@ -44,6 +45,32 @@ Friend Module Studio
 
     Public Function UI(Of T)(ByVal f As Func(Of T)) As T
         Return DirectCast(Main.Invoke(f), T)
+    End Function
+
+    ''' <summary>Starts a step on the UI thread without waiting for it: a step that opens a modal dialog.</summary>
+    Public Sub UIBegin(ByVal a As Action)
+        Main.BeginInvoke(a)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for a modal dialog of the studio's UI thread (a message box or a file dialog),
+    ''' types FileName into a file dialog, clicks the button named and returns the dialog's title.
+    ''' </summary>
+    Public Function Answer(ByVal Button As String, Optional ByVal FileName As String = Nothing) As String
+        Dim dlg As Form = Nothing
+        WaitFor(Function()
+                    dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                    Return dlg IsNot Nothing
+                End Function)
+        Dim title As String = UI(Function()
+                                     For Each c As Control In dlg.Controls
+                                         If FileName IsNot Nothing AndAlso c.GetType Is GetType(ComboBox) AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = FileName
+                                     Next
+                                     dlg.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Button).PerformClick()
+                                     Return dlg.Text
+                                 End Function)
+        WaitFor(Function() Not dlg.Visible)
+        Return title
     End Function
 
     ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
