@@ -464,7 +464,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub HelpPRINEZOWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIHelpPRINEZOWeb.Click
-        Windows.Forms.Help.ShowHelp(Me, "http://www.optimization-studio.example", HelpNavigator.Topic)
+        ' Without a HelpNavigator: Mono's Help ignores the navigator overloads.
+        Windows.Forms.Help.ShowHelp(Me, "http://www.optimization-studio.example")
     End Sub
 
     Private Sub HelpUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIHelpUpdates.Click
@@ -638,8 +639,8 @@ Partial Public Class MainForm
             UpdateForm.DoLoadJobs()
         End If
         ' Read at the end of Load, so the first Activated event afterwards picks up the command
-        ' line file.
-        m_sCmdLineFileName = Command()
+        ' line file. A name with spaces comes quoted and is taken without its quotes.
+        m_sCmdLineFileName = Command().Trim(""""c)
     End Sub
 
     Private Sub MainForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

@@ -21,7 +21,11 @@ Friend Module Studio
     Private Sub Start()
         ' The studio keeps its settings in the registry: the tests use a registry of their own
         ' (Mono's emulation reads its folder from MONO_REGISTRY_PATH), new for each run.
-        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", NewFolder())
+        Dim sRegistry As String = NewFolder()
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", sRegistry)
+        ' That moves only HKEY_LOCAL_MACHINE: Mono keeps HKEY_CURRENT_USER in ~/.mono/registry,
+        ' fixed from HOME at start-up, so its store folder is set before the first registry use.
+        GetType(Registry).Assembly.GetType("Microsoft.Win32.KeyHandler")?.GetField("user_store", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.SetValue(Nothing, sRegistry)
         ' Windows provides the user's documents folder; Mono's registry has to be given it.
         Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders").SetValue("Personal", Path.GetTempPath)
         m_UIThread = New Thread(Sub() PRINEZOStudio.My.MyApplication.Main(New String() {}))

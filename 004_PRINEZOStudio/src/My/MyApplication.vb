@@ -19,11 +19,11 @@ Namespace My
             Dim i As Integer
 
             For i = 0 To e.CommandLine.Count - 1
-                ' Each argument gets a leading space: "a" and "b.mod" give " a b.mod".
+                ' The arguments are joined with spaces: "a" and "b.mod" give "a b.mod".
                 sTemp = sTemp & " " & e.CommandLine(i)
             Next
 
-            CommandLineParam = sTemp
+            CommandLineParam = LTrim(sTemp)
             sTemp = Nothing
             i = Nothing
         End Function
