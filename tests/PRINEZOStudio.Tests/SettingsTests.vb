@@ -56,13 +56,13 @@ Public Class SettingsTests
             m.BeginInvoke(New Action(Sub() f.ButtonOK.PerformClick()))
             Answer("Abort")
             ' Abort puts the saved path back and keeps the dialog open; nothing is stored.
-            Assert.Equal(m.m_sLocationOfMOPSDLL, Studio.UI(Function() f.TBLocationOfMOPSDLL.Text))
+            Studio.WaitFor(Function() f.TBLocationOfMOPSDLL.Text = m.m_sLocationOfMOPSDLL)
             Assert.True(Studio.UI(Function() f.Visible))
 
             Studio.UI(Sub() f.TBAMPLBufferMaxSize.Text = "1023")
             m.BeginInvoke(New Action(Sub() f.ValidateChildren()))
             Answer("OK")
-            Assert.Equal(CStr(m.m_iAMPLBufferMaxSize), Studio.UI(Function() f.TBAMPLBufferMaxSize.Text))
+            Studio.WaitFor(Function() f.TBAMPLBufferMaxSize.Text = CStr(m.m_iAMPLBufferMaxSize))
             Assert.Equal(saved, Snapshot())
         Finally
             Studio.UI(Sub() f.ButtonCancel.PerformClick())
@@ -136,6 +136,8 @@ Public Class SettingsTests
                               cm.ModelIsDirty = False
                               cm.ModelForm.Close()
                           Next
+                          ' The model items stay as the last model left them; the studio starts without.
+                          m.EnablePRINEZOOpItems = False
                       End Sub)
         End Try
     End Sub
