@@ -463,15 +463,15 @@ Public Class CModel
             Dim xminmxVal As String = PrinezoModelInstance.get_Parameter("xminmx").ToString
 
             ' Reading a profile replaces the solver parameters. xminmx is therefore read before
-            ' and written back afterwards, but only for Lindo and AMPL models; other model types
-            ' keep the profile's value.
+            ' and written back afterwards, but only for Lindo, AMPL and MPL models; other model
+            ' types keep the profile's value.
             If UseProfile.IsDefaultProfile Then
                 PrinezoModelInstance.ReadProfile(m_sFileNamePROTemp)
             Else
                 PrinezoModelInstance.ReadProfile(UseProfile.PROFileName)
             End If
             'set xminmx to saved state 
-            If ModelType = eModelTypes.eiLindo Or ModelType = eModelTypes.eiAMPL Or ModelType = eModelTypes.eiAMPL Then
+            If ModelType = eModelTypes.eiLindo Or ModelType = eModelTypes.eiAMPL Or ModelType = eModelTypes.eiMPL Then
                 PrinezoModelInstance.set_Parameter("xminmx", xminmxVal)
             End If
             xminmxVal = Nothing
@@ -555,8 +555,8 @@ Public Class CModel
     End Sub
 
     ''' <summary>
-    ''' The last step clears m_bWaitForOptFinished, which releases the worker waiting in
-    ''' WaitToFinishOptimization.
+    ''' The last step, or a solution summary that could not be written, clears
+    ''' m_bWaitForOptFinished, which releases the worker waiting in WaitToFinishOptimization.
     ''' </summary>
     Public Sub OptimizationFinished_PrinezoModelInstance() Handles PrinezoModelInstance.OptimizationFinished
         TimerProgress.Enabled = False
@@ -621,10 +621,12 @@ Public Class CModel
             ' to their own MSS file.
             If m_CurrProfileInUse.IsDefaultProfile Then
                 If Not WriteSolutionSummary(GetFileNameFromTabPage(eFileTypes.eiMSS), PrinezoModelInstance) Then
+                    m_bWaitForOptFinished = False
                     Exit Sub
                 End If
             Else
                 If Not WriteSolutionSummary(m_CurrProfileInUse.MSSFileName, PrinezoModelInstance) Then
+                    m_bWaitForOptFinished = False
                     Exit Sub
                 End If
             End If
@@ -634,13 +636,11 @@ Public Class CModel
         If m_CurrProfileInUse.IsDefaultProfile Then
             ModelForm.SetLabelText("Reloading files...", ModelForm.LabelCurrOp, Color.Black)
             EnablePrinezoSyntaxEditEvents(False)
-            ' Windows file names are case-insensitive, so the upper-cased path still finds the
-            ' files written under lowercase names.
-            If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".mss"))) Then
+            If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".mss")) Then
                 GetFIFromFIType(eFileTypes.eiMSS).LoadFile(False)
                 ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiMSS), True)
             End If
-            If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".sta"))) Then
+            If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".sta")) Then
                 GetFIFromFIType(eFileTypes.eiSTA).LoadFile(False)
             End If
             TimerProgress.Enabled = False
@@ -669,13 +669,13 @@ Public Class CModel
     ''' </summary>
     Private Sub DoAfterOptimize()
         If m_CurrProfileInUse.IsDefaultProfile Then
-            If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".lps"))) Then
+            If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".lps")) Then
                 GetFIFromFIType(eFileTypes.eiLPS).LoadFile(False)
                 ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiLPS), True)
             Else
                 RemoveFIOfFIType(eFileTypes.eiLPS)
             End If
-            If (IsIPModel Or File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".ips")))) And m_bUseDeafultProfileOnly Then
+            If (IsIPModel Or File.Exists(Path.ChangeExtension(m_sFileNameModel, ".ips"))) And m_bUseDeafultProfileOnly Then
                 GetFIFromFIType(eFileTypes.eiIPS).LoadFile(False)
                 ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiIPS), True)
             Else
@@ -796,21 +796,21 @@ Public Class CModel
             Exit Sub
         End Try
 
-        If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".lps"))) Then
+        If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".lps")) Then
             GetFIFromFIType(eFileTypes.eiLPS).LoadFile(False)
             ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiLPS), True)
         End If
-        If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".ips"))) Then
+        If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".ips")) Then
             GetFIFromFIType(eFileTypes.eiIPS).LoadFile(False)
             ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiIPS), True)
         Else
             RemoveFIOfFIType(eFileTypes.eiIPS)
         End If
-        If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".mss"))) Then
+        If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".mss")) Then
             GetFIFromFIType(eFileTypes.eiMSS).LoadFile(False)
             ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiMSS), True)
         End If
-        If File.Exists(Path.ChangeExtension(UCase(m_sFileNameModel), UCase(".sta"))) Then
+        If File.Exists(Path.ChangeExtension(m_sFileNameModel, ".sta")) Then
             GetFIFromFIType(eFileTypes.eiSTA).bIsDirty = False
             GetFIFromFIType(eFileTypes.eiSTA).LoadFile(False)
             ModelForm.SetTabVisible(GetFIFromFIType(eFileTypes.eiSTA), True)
@@ -1487,9 +1487,7 @@ Public Class CModel
 #End Region
 
     Public Function WriteSolutionSummary(ByVal sFileName As String, ByRef BckGrndPrinezoModel As LanroVio.PRINEZOModel) As Boolean
-        ' This is created outside the Try, so an exception from CreateText leaves the function
-        ' instead of returning False.
-        Dim swSSum As StreamWriter = File.CreateText(sFileName)
+        Dim swSSum As StreamWriter = Nothing
         Dim iColIdx, iMaxNameLength As Integer
         Dim sFormatString, sTmp, sSSumTitle As String
         Dim dIPSolution, dLPSolution As Double
@@ -1509,6 +1507,7 @@ Public Class CModel
             iMaxNameLength = 6 ' Header is 6 chars wide
         End If
         Try
+            swSSum = File.CreateText(sFileName)
             sSSumTitle = "PRINEZO Studio solution summary for model '" & ModelName & "'"
             swSSum.WriteLine(sSSumTitle)
             For iColIdx = 1 To sSSumTitle.Length

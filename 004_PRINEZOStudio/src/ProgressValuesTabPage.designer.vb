@@ -60,7 +60,7 @@ Partial Class ProgressValuesTabPage
         '
         'ColPropValue
         '
-        Me.ColPropValue.FillWeight = 5.076141!
+        Me.ColPropValue.FillWeight = 161.3!
         Me.ColPropValue.HeaderText = "Value"
         Me.ColPropValue.Name = "ColPropValue"
         Me.ColPropValue.ReadOnly = True
