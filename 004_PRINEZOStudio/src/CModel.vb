@@ -829,14 +829,14 @@ Public Class CModel
     ''' changes when the model is saved.
     ''' </summary>
     Public Sub ShowPRINEZOParameters()
-        Dim bIsDirty As Boolean
+        Dim bIsDirty As Integer
 
         Try
             If m_sFileNamePROTemp Is Nothing Then
                 CreateTempProfile()
             End If
             axPRINEZO.ReadProfile(m_sFileNamePROTemp)
-            axPRINEZO.ShowPropertyPage(CInt(bIsDirty))
+            axPRINEZO.ShowPropertyPage(bIsDirty)
             axPRINEZO.WriteProfile(m_sFileNamePROTemp)
         Catch exc As IOException
             MsgBox("I/O error while reading or writing PRINEZO parameters." & vbCrLf & "System message: " & exc.Message, MsgBoxStyle.Critical)

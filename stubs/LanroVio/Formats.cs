@@ -428,7 +428,9 @@ namespace LanroVio
                     }
                     if (!IsRel(ts[p])) throw Err(ts[p], "a relation (<=, >=, =) is expected, not " + ts[p] + ".");
                     string rel = ts[p].Text; p++;
+                    int before = p;
                     ParseExpr(ts, ref p, rhs, 1, file, kw);
+                    if (p == before) throw Err(ts[p], "a number or variable is expected, not " + ts[p] + ".");
                     if (ts[p].Kind != Tk.Eol && ts[p].Kind != Tk.Eof) throw Err(ts[p], "unexpected " + ts[p] + " after the constraint.");
                     if (lhs.Order.Count == 0 && rhs.Order.Count == 0) throw Err(t, "the constraint has no variables.");
                     if (name == null) name = "R" + rowNo.ToString(CultureInfo.InvariantCulture);
@@ -694,7 +696,9 @@ namespace LanroVio
                         ParseExpr(ts, ref p, lhs, 1, file, kw);
                         if (!IsRel(ts[p])) throw Err(ts[p], "a relation (<=, >=, =) is expected, not " + ts[p] + ".");
                         string rel = ts[p].Text; p++;
+                        int before = p;
                         ParseExpr(ts, ref p, rhs, 1, file, kw);
+                        if (p == before) throw Err(ts[p], "a number or variable is expected, not " + ts[p] + ".");
                         Semi();
                         if (lhs.Order.Count == 0 && rhs.Order.Count == 0) throw Err(t, "the constraint has no variables.");
                         if (name == null) name = "C" + (m.Rows.Count + 1).ToString(CultureInfo.InvariantCulture);
