@@ -1172,7 +1172,7 @@ CFilItemFound:
             Dim TheSynEd As PRINEZOEditor.Editor.SyntaxEdit = m_cModel.GetModelFItem.PrinezoSyntaxEdit
 
             'Select model file
-            SelectPrinezoTab(m_cModel.GetFIFromFIType(eFileTypes.eiMPL))
+            SelectPrinezoTab(m_cModel.GetModelFItem)
 
             'Highlight line red
             TheSynEd.Source.LineStyles.SetLineStyle(MarkLine - 1, 0)

@@ -131,13 +131,15 @@ Public Class ModelCheckTests
             ' A bad number (MPS reader), a missing ';' (the translator's "file:line:"), a missing term (MPL's error line).
             Dim cases As New List(Of Object()) From {
                 New Object() {MakeFile("e1.mps", SmallMps.Replace("X2        MYEQN       -1.0", "X2        MYEQN       -1.x")), 11, "'-1.x' is not a number"},
-                New Object() {MakeFile("e2.mod", "var x >= 0;" & vbLf & "var y >= 0;" & vbLf & "maximize z: 3*x + 2*y" & vbLf & "s.t. c1: x + y <= 4;" & vbLf & "end;" & vbLf), 4, "syntax error"},
+                New Object() {MakeFile("e2.mod", "var x >= 0;" & vbLf & "var y >= 0;" & vbLf & "maximize z: 3*x + 2*y" & vbLf & "s.t. c1: x + y <= 4;" & vbLf & "end;" & vbLf), 4, "syntax error", MakeFile("e2.dat", "data;" & vbLf & "end;" & vbLf)},
                 New Object() {MakeFile("e3.mpl", "TITLE e3;" & vbLf & "VARIABLES" & vbLf & "  x; y;" & vbLf & "MODEL" & vbLf & "  MAX z = 3 x + 2 y;" & vbLf & "SUBJECT TO" & vbLf & "  c1: x + y <= ;" & vbLf & "END" & vbLf), 7, "MPL error message at line 7"}}
             For Each c As Object() In cases
-                Dim m As CModel = OpenModel(CStr(c(0)))
+                Dim m As CModel = OpenModel(CStr(c(0)), If(c.Length > 3, CStr(c(3)), Nothing))
+                Studio.UI(Sub() m.ModelForm.SelectPrinezoTabPageByType(eFileTypes.eiDat))
                 Dim s As String = CheckSyntax(m)
                 Assert.True(s.Contains(CStr(c(2))) And Not s.Contains("Model syntax is OK!"), c(0) & ":" & vbLf & s)
-                ' The line is marked with the editor's first line style, the red "breakpoint".
+                ' The model's tab is brought forward, its line marked with the editor's first line style, the red "breakpoint".
+                Assert.Same(Studio.UI(Function() m.GetModelFItem), Studio.UI(Function() m.ModelForm.TabCtrlModel1.SelectedTab))
                 Assert.Equal(0, Studio.UI(Function() m.GetModelFItem.PrinezoSyntaxEdit.Source.LineStyles.GetLineStyle(CInt(c(1)) - 1)))
                 CloseModel(m)
             Next
