@@ -612,7 +612,7 @@ Partial Public Class MainForm
 
         ' All model items start disabled, because no model is open yet.
         EnablePRINEZOOpItems = False
-        MIViewShowOutputWindow.Checked = Not Me.dwOutput.Visible
+        MIViewShowOutputWindow.Checked = Me.dwOutput.Visible
 
 
         Try

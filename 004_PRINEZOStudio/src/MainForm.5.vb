@@ -638,7 +638,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub PrinezoSyntaxEditOutput_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PrinezoSyntaxEditOutput.DragDrop
-        Dim data As Object = e.Data.GetData("FileNameW")
+        Dim data As Object = e.Data.GetData(DataFormats.FileDrop)
         ' Only the first dropped file name is opened.
         Dim sFileName As String = data.GetValue(0)
         Helper.fMainForm.OpenFileOrNewModel(sFileName)

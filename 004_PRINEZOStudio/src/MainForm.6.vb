@@ -49,8 +49,8 @@ Partial Public Class MainForm
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
             ' Only a drop of exactly one file is considered. With several files FileString stays
             ' empty and is still passed to the extension check below.
-            If e.Data.GetData("FileNameW").Length = 1 And e.Data.GetData("FileNameW").GetValue(0).GetType Is Type.GetType("System.String") Then
-                FileString = e.Data.GetData("FileNameW").GetValue(0)
+            If e.Data.GetData(DataFormats.FileDrop).Length = 1 And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is Type.GetType("System.String") Then
+                FileString = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
             If Helper.IsFileExtensionValid(FileString) Then
                 e.Effect = DragDropEffects.Copy

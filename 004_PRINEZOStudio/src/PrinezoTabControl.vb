@@ -87,7 +87,7 @@ Public Class PrinezoTabControl
         Next
     End Sub
 
-    Public Sub SetTabPageOwner(ByRef AddedTabPage As PrinezoTabPage)
+    Public Sub SetTabPageOwner(ByVal AddedTabPage As PrinezoTabPage)
         AddedTabPage.Owner = Me
         AddedTabPage.Parent = Me
     End Sub

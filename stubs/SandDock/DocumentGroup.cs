@@ -103,6 +103,14 @@ namespace TD.SandDock
                 page.Dispose();
                 if (_tabs.SelectedIndex < 0 && _tabs.TabPages.Count > 0)
                     _tabs.SelectedIndex = System.Math.Min(index, _tabs.TabPages.Count - 1);
+                // Mono keeps the index of a removed selected page, leaving the page that moves
+                // into it hidden.
+                else if (_tabs.SelectedTab != null && !_tabs.SelectedTab.Visible)
+                {
+                    int selected = _tabs.SelectedIndex;
+                    _tabs.SelectedIndex = -1;
+                    _tabs.SelectedIndex = selected;
+                }
             }
             Layout.Controls.Remove(dc);
             if (Layout.SelectedControl == dc) Layout.SelectedControl = Selected;
