@@ -277,17 +277,16 @@ Partial Public Class MainForm
         'in the order they were opened. Or dock some clicked by the user
         frmActiveModel = m_lastActivatedModel
 
-        ' Every ModelForm and DebugFileForm is opened together with the first dock control, which
-        ' must therefore be a ModelForm.
+        ' Every ModelForm and DebugFileForm is opened together with the first dock control.
         adcTmp = sdManager.GetDockControls
         For i = 0 To adcTmp.Length - 1
             'first get all ModelForms opened
             If adcTmp(i).GetType Is GetType(ModelForm) And Not adcTmp(i) Is Nothing Then
-                CType(adcTmp(i), ModelForm).OpenWith(CType(adcTmp(0), ModelForm))
+                CType(adcTmp(i), ModelForm).OpenWith(CType(adcTmp(0), TD.SandDock.DockControl))
             End If
             'then get all DebugFileForms opened
             If adcTmp(i).GetType Is GetType(DebugFileForm) And Not adcTmp(i) Is Nothing Then
-                CType(adcTmp(i), DebugFileForm).OpenWith(CType(adcTmp(0), ModelForm))
+                CType(adcTmp(i), DebugFileForm).OpenWith(CType(adcTmp(0), TD.SandDock.DockControl))
             End If
         Next i
         'activate the last activated ModelForm
