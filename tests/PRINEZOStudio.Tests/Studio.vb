@@ -9,6 +9,10 @@ Imports Microsoft.Win32
 ''' </summary>
 Friend Module Studio
     Private m_UIThread As Thread
+    ''' <summary>What the main window showed when it had started: the output, and whether the
+    ''' model operations were offered.</summary>
+    Public StartOutput As String
+    Public StartOpItemsEnabled As Boolean
 
     ''' <summary>The main window, started on first use.</summary>
     Public ReadOnly Property Main() As PRINEZOStudio.MainForm
@@ -39,6 +43,8 @@ Friend Module Studio
         Loop
         ' The command line is read last in MainForm_Load.
         WaitFor(Function() Main.Visible AndAlso Main.m_sCmdLineFileName IsNot Nothing)
+        StartOutput = Output()
+        StartOpItemsEnabled = UI(Function() Main.ToolBarButtonOptimize.Enabled)
     End Sub
 
     ''' <summary>Runs a step on the studio's UI thread.</summary>
