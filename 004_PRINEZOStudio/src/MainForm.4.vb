@@ -277,17 +277,16 @@ Partial Public Class MainForm
         'in the order they were opened. Or dock some clicked by the user
         frmActiveModel = m_lastActivatedModel
 
-        ' Every ModelForm and DebugFileForm is opened together with the first dock control, which
-        ' must therefore be a ModelForm.
+        ' Every ModelForm and DebugFileForm is opened together with the first dock control.
         adcTmp = sdManager.GetDockControls
         For i = 0 To adcTmp.Length - 1
             'first get all ModelForms opened
             If adcTmp(i).GetType Is GetType(ModelForm) And Not adcTmp(i) Is Nothing Then
-                CType(adcTmp(i), ModelForm).OpenWith(CType(adcTmp(0), ModelForm))
+                CType(adcTmp(i), ModelForm).OpenWith(CType(adcTmp(0), TD.SandDock.DockControl))
             End If
             'then get all DebugFileForms opened
             If adcTmp(i).GetType Is GetType(DebugFileForm) And Not adcTmp(i) Is Nothing Then
-                CType(adcTmp(i), DebugFileForm).OpenWith(CType(adcTmp(0), ModelForm))
+                CType(adcTmp(i), DebugFileForm).OpenWith(CType(adcTmp(0), TD.SandDock.DockControl))
             End If
         Next i
         'activate the last activated ModelForm
@@ -464,7 +463,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub HelpPRINEZOWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIHelpPRINEZOWeb.Click
-        Windows.Forms.Help.ShowHelp(Me, "http://www.optimization-studio.example", HelpNavigator.Topic)
+        ' Without a HelpNavigator: Mono's Help ignores the navigator overloads.
+        Windows.Forms.Help.ShowHelp(Me, "http://www.optimization-studio.example")
     End Sub
 
     Private Sub HelpUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIHelpUpdates.Click
@@ -612,7 +612,7 @@ Partial Public Class MainForm
 
         ' All model items start disabled, because no model is open yet.
         EnablePRINEZOOpItems = False
-        MIViewShowOutputWindow.Checked = Not Me.dwOutput.Visible
+        MIViewShowOutputWindow.Checked = Me.dwOutput.Visible
 
 
         Try
@@ -638,8 +638,8 @@ Partial Public Class MainForm
             UpdateForm.DoLoadJobs()
         End If
         ' Read at the end of Load, so the first Activated event afterwards picks up the command
-        ' line file.
-        m_sCmdLineFileName = Command()
+        ' line file. A name with spaces comes quoted and is taken without its quotes.
+        m_sCmdLineFileName = Command().Trim(""""c)
     End Sub
 
     Private Sub MainForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
