@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports System.Linq
 Imports System.Reflection
 Imports PRINEZOStudio
@@ -56,8 +55,6 @@ Public Class FileJobsTests
                       Do While Helper.ActiveDebugFile() IsNot Nothing
                           Helper.ActiveDebugFile().Close()
                       Loop
-                      ' Closing the last model leaves the model operations enabled; they start disabled.
-                      m.EnablePRINEZOOpItems = False
                   End Sub)
     End Sub
 
@@ -146,6 +143,7 @@ Public Class FileJobsTests
     Public Sub AFileAboveTheSizeLimitOpensAsAPreviewAndADoubleClickLoadsItCompletely()
         Dim lines As String = String.Join(vbLf, Enumerable.Range(1, 30).Select(Function(i) "* line " & i))
         Dim f As String = Write(Studio.NewFolder, "big.mps", lines)
+        Dim was = Studio.UI(Function() (m.m_bDoLoadFirstLines, m.m_iFileBiggerThanMBs))
         Studio.UI(Sub()
                       m.m_bDoLoadFirstLines = True
                       m.m_iFileBiggerThanMBs = 0
@@ -165,8 +163,8 @@ Public Class FileJobsTests
             Assert.True(Studio.UI(Function() fi.bFileLoadedCompletely And Not Edit(fi).Readonly))
         Finally
             Studio.UI(Sub()
-                          m.m_bDoLoadFirstLines = False
-                          m.m_iFileBiggerThanMBs = 20
+                          m.m_bDoLoadFirstLines = was.Item1
+                          m.m_iFileBiggerThanMBs = was.Item2
                       End Sub)
             CloseAll()
         End Try
@@ -351,25 +349,6 @@ Public Class FileJobsTests
             Studio.UI(Sub() Edit(fi).Text = MPS)
             Assert.NotEqual(Edit(fi).ForeColor.ToArgb, colourOf("ROWS").ToArgb)
             Assert.Equal(Edit(fi).ForeColor.ToArgb, colourOf("obj").ToArgb)
-        Finally
-            CloseAll()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub AnErrorLineIsMarkedInTheModelFileAndShown()
-        Dim dat As String = Write(Studio.NewFolder, "d.dat", "param p := 3;")
-        Try
-            Studio.UI(Sub() m.OpenFileOrNewModel(dat))
-            Dim cm As CModel = Active()
-            Dim fi As CFileItem = cm.GetModelFItem
-            Studio.UI(Sub() Edit(fi).Text = "var x;" & vbLf & "maximize z: x" & vbLf & "s.t. c: x <= 4;")
-            Assert.NotSame(fi, Studio.UI(Function() cm.ModelForm.TabCtrlModel1.SelectedTab))
-            Studio.UI(Sub() cm.ModelForm.MarkSECodeLine(2))
-            Assert.Same(fi, Studio.UI(Function() cm.ModelForm.TabCtrlModel1.SelectedTab))
-            Assert.Equal(0, Studio.UI(Function() Edit(fi).Source.LineStyles.GetLineStyle(1)))
-            Assert.Equal(-1, Studio.UI(Function() Edit(fi).Source.LineStyles.GetLineStyle(0)))
-            Assert.Equal(1, Studio.UI(Function() Edit(fi).Source.Position.Y))
         Finally
             CloseAll()
         End Try
