@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Threading
 Imports Microsoft.Win32
 
@@ -9,6 +10,10 @@ Imports Microsoft.Win32
 ''' </summary>
 Friend Module Studio
     Private m_UIThread As Thread
+    ''' <summary>What the main window showed when it had started: the output, and whether the
+    ''' model operations were offered.</summary>
+    Public StartOutput As String
+    Public StartOpItemsEnabled As Boolean
 
     ''' <summary>The main window, started on first use.</summary>
     Public ReadOnly Property Main() As PRINEZOStudio.MainForm
@@ -21,7 +26,11 @@ Friend Module Studio
     Private Sub Start()
         ' The studio keeps its settings in the registry: the tests use a registry of their own
         ' (Mono's emulation reads its folder from MONO_REGISTRY_PATH), new for each run.
-        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", NewFolder())
+        Dim sRegistry As String = NewFolder()
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", sRegistry)
+        ' That moves only HKEY_LOCAL_MACHINE: Mono keeps HKEY_CURRENT_USER in ~/.mono/registry,
+        ' fixed from HOME at start-up, so its store folder is set before the first registry use.
+        GetType(Registry).Assembly.GetType("Microsoft.Win32.KeyHandler")?.GetField("user_store", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.SetValue(Nothing, sRegistry)
         ' Windows provides the user's documents folder; Mono's registry has to be given it.
         Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders").SetValue("Personal", Path.GetTempPath)
         m_UIThread = New Thread(Sub() PRINEZOStudio.My.MyApplication.Main(New String() {}))
@@ -35,6 +44,8 @@ Friend Module Studio
         Loop
         ' The command line is read last in MainForm_Load.
         WaitFor(Function() Main.Visible AndAlso Main.m_sCmdLineFileName IsNot Nothing)
+        StartOutput = Output()
+        StartOpItemsEnabled = UI(Function() Main.ToolBarButtonOptimize.Enabled)
     End Sub
 
     ''' <summary>Runs a step on the studio's UI thread.</summary>
@@ -44,6 +55,32 @@ Friend Module Studio
 
     Public Function UI(Of T)(ByVal f As Func(Of T)) As T
         Return DirectCast(Main.Invoke(f), T)
+    End Function
+
+    ''' <summary>Starts a step on the UI thread without waiting for it: a step that opens a modal dialog.</summary>
+    Public Sub UIBegin(ByVal a As Action)
+        Main.BeginInvoke(a)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for a modal dialog of the studio's UI thread (a message box or a file dialog),
+    ''' types FileName into a file dialog, clicks the button named and returns the dialog's title.
+    ''' </summary>
+    Public Function Answer(ByVal Button As String, Optional ByVal FileName As String = Nothing) As String
+        Dim dlg As Form = Nothing
+        WaitFor(Function()
+                    dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                    Return dlg IsNot Nothing
+                End Function)
+        Dim title As String = UI(Function()
+                                     For Each c As Control In dlg.Controls
+                                         If FileName IsNot Nothing AndAlso c.GetType Is GetType(ComboBox) AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = FileName
+                                     Next
+                                     dlg.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Button).PerformClick()
+                                     Return dlg.Text
+                                 End Function)
+        WaitFor(Function() Not dlg.Visible)
+        Return title
     End Function
 
     ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
