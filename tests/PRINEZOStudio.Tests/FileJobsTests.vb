@@ -45,19 +45,6 @@ Public Class FileJobsTests
         Return f
     End Function
 
-    ''' <summary>Closes every model and debug view without the unsaved-changes question.</summary>
-    Private Sub CloseAll()
-        Studio.UI(Sub()
-                      For Each cm As CModel In Helper.Models.Cast(Of CModel).ToList()
-                          cm.ModelIsDirty = False
-                          cm.ModelForm.Close()
-                      Next
-                      Do While Helper.ActiveDebugFile() IsNot Nothing
-                          Helper.ActiveDebugFile().Close()
-                      Loop
-                  End Sub)
-    End Sub
-
     <Fact>
     Public Sub NewModelOfEachKindFromTheFileMenuAndTheToolbarDropDown()
         Dim items() As MenuItem = {m.MINewModelMPS, m.MINewModelAMPL, m.MINewModelTriplet, m.MINewModelLindo, m.MINewModelMPL,
@@ -74,10 +61,10 @@ Public Class FileJobsTests
                 Assert.Equal(Helper.ModFileTypeFromModelType(kinds(i Mod 5)), cm.GetModelFItem.eiFileType)
                 Assert.Equal("Model", Studio.UI(Function() cm.GetModelFItem.Text))
                 Assert.Equal("", Studio.UI(Function() Edit(cm.GetModelFItem).Text))
-                CloseAll()
+                Studio.CloseAll()
             Next
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -90,11 +77,11 @@ Public Class FileJobsTests
             Studio.Answer("Open", f)
             Studio.WaitFor(opened)
             Assert.Contains("read from file " & f, Studio.Output())
-            CloseAll()
+            Studio.CloseAll()
 
             Studio.UI(Sub() m.MIFile.MenuItems.Cast(Of MenuItem).Last(Function(i) i.Text.EndsWith(Path.GetFileName(f))).PerformClick())
             Studio.WaitFor(opened)
-            CloseAll()
+            Studio.CloseAll()
 
             Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {f}), 0, 10, 10, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
             Studio.UI(Sub() Raise(m.PanelMain, "OnDragEnter", drag))
@@ -103,7 +90,7 @@ Public Class FileJobsTests
             Studio.UI(Sub() Raise(m.PanelMain, "OnDragDrop", drag))
             Studio.WaitFor(opened)
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -127,7 +114,7 @@ Public Class FileJobsTests
                 Assert.Equal(c.Item3, cm.ModelType)
                 Assert.Equal(Path.GetFileNameWithoutExtension(f), cm.ModelName)
                 Assert.Equal(1, Studio.UI(Function() Helper.Models.Count))
-                CloseAll()
+                Studio.CloseAll()
             Next
 
             Dim debug As String = Write(dir, "a.debug.txt", "debug dump")
@@ -135,7 +122,7 @@ Public Class FileJobsTests
             Assert.Equal("debug dump", Studio.UI(Function() Helper.ActiveDebugFile().PrinezoSyntaxEditDEBUG.Text))
             Assert.Equal(0, Studio.UI(Function() Helper.Models.Count))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -166,7 +153,7 @@ Public Class FileJobsTests
                           m.m_bDoLoadFirstLines = was.Item1
                           m.m_iFileBiggerThanMBs = was.Item2
                       End Sub)
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -189,13 +176,13 @@ Public Class FileJobsTests
             Studio.UI(Sub() m.MISaveModel.PerformClick())
             Assert.Equal("var y;", File.ReadAllText(Path.Combine(dir, "saved.mod")))
             Assert.Equal("saved", Studio.UI(Function() Helper.ActiveModel.ModelForm.ShowTabText))
-            CloseAll()
+            Studio.CloseAll()
 
             Studio.UI(Sub() m.OpenFileOrNewModel(Path.Combine(dir, "saved.msm")))
             Dim tabs = Studio.UI(Function() Helper.ActiveModel.ModelForm.TabCtrlModel1.TabPages.OfType(Of CFileItem).Select(Function(t) t.Text & "=" & Edit(t).Text).ToArray())
             Assert.Equal({"Model=var y;", "prices=param p := 3;"}, tabs)
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -215,7 +202,7 @@ Public Class FileJobsTests
             Assert.Equal("NAME g", File.ReadAllText(Path.Combine(dir, "h.mps")))
             Assert.Equal(Path.Combine(dir, "h.mps"), Studio.UI(Function() Helper.ActiveModel.GetModelFItem.sFileName))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -238,7 +225,7 @@ Public Class FileJobsTests
             Studio.WaitFor(Function() Helper.Models.Count = 0)
             Assert.Equal("NAME b", File.ReadAllText(Path.ChangeExtension(f, ".mps")))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -254,7 +241,7 @@ Public Class FileJobsTests
             Studio.UI(Sub() m.MIEditRedo.PerformClick())
             Assert.Equal("NAME t" & vbLf & "ROWS", Studio.UI(Function() e.Text))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -278,7 +265,7 @@ Public Class FileJobsTests
             Assert.Equal("tNAME", Studio.UI(Function() Edit(fi).Text))
             Assert.Equal("NAME ", Studio.UI(Function() Clipboard.GetText()))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -293,7 +280,7 @@ Public Class FileJobsTests
             Studio.UI(Sub() m.MIViewShowLineNumbers.PerformClick())
             Assert.False(Studio.UI(Function() fi.bLineNumersVisible Or m.MIViewShowLineNumbers.Checked))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -310,7 +297,7 @@ Public Class FileJobsTests
             Assert.Equal("Line 3", Studio.UI(Function() m.SBPLine.Text))
             Assert.Equal("Col 4", Studio.UI(Function() m.SBPCol.Text))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -333,7 +320,7 @@ Public Class FileJobsTests
             Studio.UI(Sub() Edit(fi).Text = "NAME edited")
             Assert.True(Studio.UI(Function() Helper.ActiveModel.ModelIsDirty))
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 
@@ -350,7 +337,7 @@ Public Class FileJobsTests
             Assert.NotEqual(Edit(fi).ForeColor.ToArgb, colourOf("ROWS").ToArgb)
             Assert.Equal(Edit(fi).ForeColor.ToArgb, colourOf("obj").ToArgb)
         Finally
-            CloseAll()
+            Studio.CloseAll()
         End Try
     End Sub
 End Class

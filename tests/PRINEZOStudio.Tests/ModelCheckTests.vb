@@ -67,14 +67,6 @@ Public Class ModelCheckTests
         Return dlg
     End Function
 
-    ''' <summary>Closes a model the test has finished with, unsaved changes dropped.</summary>
-    Private Sub CloseModel(ByVal m As CModel)
-        Studio.UI(Sub()
-                      m.ModelIsDirty = False
-                      m.ModelForm.Close()
-                  End Sub)
-    End Sub
-
     Private Function Dims(ByVal Cols As Integer, ByVal Rows As Integer, ByVal NZ As Integer) As String
         Return "Model dimensions: " & Cols & " columns, " & Rows & " rows, " & NZ & " nonzeros."
     End Function
@@ -113,7 +105,7 @@ Public Class ModelCheckTests
                     Dim m As CModel = OpenModel(CStr(c(0)), CStr(c(1)))
                     Dim s As String = CheckSyntax(m)
                     Assert.True(s.Contains(CStr(c(3))) And s.Contains("Model syntax is OK!"), c(0) & ":" & vbLf & s)
-                    CloseModel(m)
+                    Studio.CloseModel(m)
                 Finally
                     If CBool(c(2)) Then Studio.UI(Sub() Studio.Main.MIGNU.PerformClick())
                 End Try
@@ -141,7 +133,7 @@ Public Class ModelCheckTests
                 ' The model's tab is brought forward, its line marked with the editor's first line style, the red "breakpoint".
                 Assert.Same(Studio.UI(Function() m.GetModelFItem), Studio.UI(Function() m.ModelForm.TabCtrlModel1.SelectedTab))
                 Assert.Equal(0, Studio.UI(Function() m.GetModelFItem.PrinezoSyntaxEdit.Source.LineStyles.GetLineStyle(CInt(c(1)) - 1)))
-                CloseModel(m)
+                Studio.CloseModel(m)
             Next
         Finally
             Studio.Main.m_sLocationOfAMPLEXE = sAMPL
@@ -167,7 +159,7 @@ Public Class ModelCheckTests
             Assert.Equal(target, Studio.UI(Function() conv.GetModelFItem.TabPageType.ToString.Substring(2)))
             Studio.UI(Sub() conv.m_sFileNameModel = Path.Combine(Studio.NewFolder(), "c.msm"))
             Assert.Contains(Dims(3, 3, 5), CheckSyntax(conv))
-            CloseModel(conv)
+            Studio.CloseModel(conv)
         Next
     End Sub
 
@@ -188,7 +180,7 @@ Public Class ModelCheckTests
             Dim text As String = Studio.UI(Function() conv.GetModelFItem.PrinezoSyntaxEdit.Text)
             Assert.DoesNotContain("production", text)
             Assert.DoesNotContain("capacity", text)
-            CloseModel(conv)
+            Studio.CloseModel(conv)
         Next
     End Sub
     <Fact>

@@ -120,13 +120,8 @@ end;
         If Studio.UI(Function() model.CurrOp = CurrentOp.OpNone) Then
             Studio.UI(Sub() model.ModelForm.Close())
         Else
-            m.BeginInvoke(New Action(Sub() model.ModelForm.Close()))
-            Dim box As Form = Nothing
-            Studio.WaitFor(Function()
-                               box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
-                               Return box IsNot Nothing
-                           End Function)
-            Studio.UI(Sub() box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+            Studio.UIBegin(Sub() model.ModelForm.Close())
+            Studio.Answer("Yes")
         End If
         Studio.WaitFor(Function() Not Helper.Models.Cast(Of CModel).Contains(model))
     End Sub

@@ -34,13 +34,6 @@ Public Class ParameterTestTests
                          End Function)
     End Function
 
-    Private Sub CloseModel(ByVal m As CModel)
-        Studio.UI(Sub()
-                      m.ModelIsDirty = False
-                      m.ModelForm.Close()
-                  End Sub)
-    End Sub
-
     Private Function Grid(ByVal m As CModel) As PrinezoProfileDGVEditor
         Return m.ModelForm.m_fPrinezoTestParamsTabPage.PrinezoTestParamsDGVEditor
     End Function
@@ -84,7 +77,7 @@ Public Class ParameterTestTests
             Studio.UI(Sub() Studio.Main.MIParamTest.PerformClick())
             Assert.True(Studio.UI(Function() Shown() And Studio.Main.MIParamTest.Checked))
         Finally
-            CloseModel(m)
+            Studio.CloseModel(m)
         End Try
     End Sub
 
@@ -122,7 +115,7 @@ Public Class ParameterTestTests
                           Assert.False(g.PrinezoCtrlsCol.Contains("1 1"))
                       End Sub)
         Finally
-            CloseModel(m)
+            Studio.CloseModel(m)
         End Try
     End Sub
 
@@ -156,7 +149,7 @@ Public Class ParameterTestTests
                           Assert.Contains("xlpmth=0" & vbLf, File.ReadAllText(DirectCast(colProfiles(2), CPrinezoProfile).PROFileName))
                       End Sub)
         Finally
-            CloseModel(m)
+            Studio.CloseModel(m)
         End Try
     End Sub
 
@@ -180,7 +173,7 @@ Public Class ParameterTestTests
                           Assert.Equal("-3", CStr(r.Item(m.ModelForm.m_fParamReportTabPage.colIPFuncVal.Index, 1).Value))
                       End Sub)
         Finally
-            CloseModel(m)
+            Studio.CloseModel(m)
         End Try
     End Sub
 
@@ -199,7 +192,7 @@ Public Class ParameterTestTests
                           Assert.Equal(File.ReadAllText(DirectCast(m.colPRINEZOProfiles("Profile_1"), CPrinezoProfile).LPSFileName).Replace(vbCr, ""), fi.PrinezoSyntaxEdit.Text.Replace(vbCr, ""))
                       End Sub)
         Finally
-            CloseModel(m)
+            Studio.CloseModel(m)
         End Try
     End Sub
 End Class

@@ -83,6 +83,27 @@ Friend Module Studio
         Return title
     End Function
 
+    ''' <summary>Closes a model's window, unsaved changes dropped.</summary>
+    Public Sub CloseModel(ByVal m As PRINEZOStudio.CModel)
+        UI(Sub()
+               m.ModelIsDirty = False
+               m.ModelForm.Close()
+           End Sub)
+    End Sub
+
+    ''' <summary>Closes every model and debug viewer, unsaved changes dropped.</summary>
+    Public Sub CloseAll()
+        UI(Sub()
+               For Each m As PRINEZOStudio.CModel In PRINEZOStudio.Helper.Models
+                   m.ModelIsDirty = False
+               Next
+               For Each d As TD.SandDock.DockControl In Main.sdManager.GetDockControls
+                   If TypeOf d Is TD.SandDock.TabbedDocument Then d.Close()
+               Next
+           End Sub)
+        Assert.Equal(0, UI(Function() PRINEZOStudio.Helper.Models.Count))
+    End Sub
+
     ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
     Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
         Dim t As DateTime = Now.AddSeconds(Seconds)

@@ -76,7 +76,7 @@ Public Class WindowJobsTests
         Assert.Equal(2, Studio.UI(Function() m.ModelForm.LayoutSystem.Controls.Count))
         Assert.Same(m.ModelForm, Studio.UI(Function() f.sdManager.ActiveTabbedDocument))
         Assert.Equal(Studio.UI(Function() CInt(0.25 * f.PanelMain.Height)), Studio.UI(Function() OutputWindow().Parent.Height))
-        CloseAll()
+        Studio.CloseAll()
     End Sub
 
     <Fact>
@@ -97,7 +97,7 @@ Public Class WindowJobsTests
         Assert.Same(m2, Studio.UI(Function() Helper.Models(1)))
         Assert.Equal(1, Studio.UI(Function() Helper.Models.Count))
         Assert.True(Studio.UI(Function() m2.ModelForm.Visible And f.sdManager.ActiveTabbedDocument Is m2.ModelForm))
-        CloseAll()
+        Studio.CloseAll()
     End Sub
 
     <Fact>
@@ -134,7 +134,7 @@ Public Class WindowJobsTests
         ClickToolBar(f.ToolBarButtonSplitHor)
         Assert.Same(mf.TabCtrlModel1, Studio.UI(Function() data.Parent))
         Assert.False(Studio.UI(Function() mf.m_bHSplitOn Or f.ToolBarButtonSplitHor.Pushed))
-        CloseAll()
+        Studio.CloseAll()
     End Sub
 
     <Fact>
@@ -163,7 +163,7 @@ Public Class WindowJobsTests
         TabMenu(mf, 2, mf.TSMItemCloseTab)
         Assert.Equal(New String() {"Model", "Data2"}, Studio.UI(Function() TabTexts(mf)))
         Assert.False(Studio.UI(Function() f.MIParamTest.Checked))
-        CloseAll()
+        Studio.CloseAll()
     End Sub
 
     <Fact>
@@ -184,7 +184,7 @@ Public Class WindowJobsTests
         Studio.WaitFor(Function() TabTexts(mf)(1) = "Prices")
         Assert.True(Studio.UI(Function() m.colFileItems.Contains("Prices")))
         Assert.Contains("descr=""Prices""", File.ReadAllText(Path.Combine(dir, "plan.msm")))
-        CloseAll()
+        Studio.CloseAll()
     End Sub
 
     <Fact>
@@ -196,7 +196,7 @@ Public Class WindowJobsTests
         AddDataTab(mf)
         Assert.Contains("DATAFILE(""plan.Data1.dat"")", Studio.UI(Function() m.GetModelFItem.PrinezoSyntaxEdit.Text))
         Assert.True(Studio.UI(Function() m.ModelIsDirty))
-        CloseAll()
+        Studio.CloseAll()
     End Sub
 
     ' ---- steps a user takes, through the studio's own controls ----
@@ -258,18 +258,6 @@ Public Class WindowJobsTests
     Private Function Documents() As DockControl()
         Return Array.FindAll(f.sdManager.GetDockControls, Function(c) TypeOf c Is TabbedDocument)
     End Function
-
-    Private Sub CloseAll()
-        Studio.UI(Sub()
-                      For Each m As CModel In Helper.Models
-                          m.ModelIsDirty = False
-                      Next
-                      For Each d As DockControl In Documents()
-                          d.Close()
-                      Next
-                  End Sub)
-        Assert.Equal(0, Studio.UI(Function() Helper.Models.Count))
-    End Sub
 
     Private Shared Function TabTexts(ByVal mf As ModelForm) As String()
         Dim s As New List(Of String)
