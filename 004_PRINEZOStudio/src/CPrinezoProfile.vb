@@ -49,31 +49,36 @@ Public Class CPrinezoProfile
 
     Public ReadOnly Property PROFileName() As String
         Get
-            Return m_sPath & "\" & m_sName & ".pro"
+            Return ProfileFile(".pro")
         End Get
     End Property
 
     Public ReadOnly Property LPSFileName() As String
         Get
-            Return m_sPath & "\" & m_sName & ".lps"
+            Return ProfileFile(".lps")
         End Get
     End Property
 
     Public ReadOnly Property IPSFileName() As String
         Get
-            Return m_sPath & "\" & m_sName & ".ips"
+            Return ProfileFile(".ips")
         End Get
     End Property
 
     Public ReadOnly Property STAFileName() As String
         Get
-            Return m_sPath & "\" & m_sName & ".sta"
+            Return ProfileFile(".sta")
         End Get
     End Property
 
     Public ReadOnly Property MSSFileName() As String
         Get
-            Return m_sPath & "\" & m_sName & ".mss"
+            Return ProfileFile(".mss")
         End Get
     End Property
+
+    ''' <summary>The profile's file with this extension: path\name.ext.</summary>
+    Private Function ProfileFile(ByVal sExt As String) As String
+        Return m_sPath & "\" & m_sName & sExt
+    End Function
 End Class
