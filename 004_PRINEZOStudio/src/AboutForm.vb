@@ -23,7 +23,7 @@ Public Class AboutForm
     Private Sub LinkAMPL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkAMPL.Click
         ' The shell opens this URL in the default browser; keep it matching the designer's link
         ' text.
-        System.Diagnostics.Process.Start("http://www.ampl.com")
+        Help.ShowHelp(Me, "http://www.ampl.com")
     End Sub
 
 End Class

@@ -32,11 +32,11 @@ Partial Public Class ReportBugForm
 
     Private Sub LinkPeter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkPeter.Click
         ' A mailto URI opens the default mail client; keep this address matching the link text.
-        Process.Start("mailto:support@ab.example")
+        Help.ShowHelp(Me, "mailto:support@ab.example")
     End Sub
 
     Private Sub LinkUwe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkUwe.Click
-        Process.Start("mailto:core@numerics.example")
+        Help.ShowHelp(Me, "mailto:core@numerics.example")
     End Sub
 #End Region
 

@@ -90,7 +90,7 @@ Public Class UpdateForm
 
     Private Sub LinkLabelPRINEZO_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelPRINEZO.LinkClicked
         ' The label holds the address without a scheme.
-        Process.Start("http://" & LinkLabelPRINEZO.Text)
+        Help.ShowHelp(Me, "http://" & LinkLabelPRINEZO.Text)
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click

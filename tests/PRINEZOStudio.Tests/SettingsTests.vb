@@ -199,4 +199,30 @@ Public Class SettingsTests
             WebRequest.DefaultWebProxy = proxy
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheAboutAndReportBugLinksGoToTheProgramThatShowsThem()
+        ' The help viewer that Mono's Help runs (MONO_HELP_VIEWER) is a script that notes what it got.
+        Dim dir As String = Studio.NewFolder()
+        Dim opened As String = Path.Combine(dir, "opened")
+        Dim viewer As String = Path.Combine(dir, "viewer")
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
+        Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Dim click As MethodInfo = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Try
+            Studio.UI(Sub()
+                          Using a As New AboutForm, r As New ReportBugForm
+                              a.Show(m)
+                              r.Show(m)
+                              click.Invoke(a.LinkAMPL, {EventArgs.Empty})
+                              click.Invoke(r.LinkPeter, {EventArgs.Empty})
+                          End Using
+                      End Sub)
+            Studio.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 2)
+            Assert.Equal({"http://www.ampl.com", "mailto:support@ab.example"}, File.ReadAllLines(opened).OrderBy(Function(l) l))
+        Finally
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        End Try
+    End Sub
 End Class
