@@ -20,11 +20,6 @@ Public Class FileJobsTests
         Return fi.PrinezoSyntaxEdit.Controls.OfType(Of RichTextBox).First()
     End Function
 
-    ''' <summary>Raises a control's event as the user's action would (OnDragDrop, OnMouseDown, ...).</summary>
-    Private Shared Sub Raise(ByVal c As Control, ByVal OnEvent As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(OnEvent, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, New Object() {e})
-    End Sub
-
     Private Shared Function Write(ByVal Dir As String, ByVal Name As String, ByVal Text As String) As String
         Dim f As String = Path.Combine(Dir, Name)
         File.WriteAllText(f, Text)
@@ -84,10 +79,10 @@ Public Class FileJobsTests
             Studio.CloseAll()
 
             Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {f}), 0, 10, 10, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
-            Studio.UI(Sub() Raise(m.PanelMain, "OnDragEnter", drag))
+            Studio.UI(Sub() Studio.Raise(m.PanelMain, "OnDragEnter", drag))
             Assert.True(m.PanelMain.AllowDrop)
             Assert.Equal(DragDropEffects.Copy, drag.Effect)
-            Studio.UI(Sub() Raise(m.PanelMain, "OnDragDrop", drag))
+            Studio.UI(Sub() Studio.Raise(m.PanelMain, "OnDragDrop", drag))
             Studio.WaitFor(opened)
         Finally
             Studio.CloseAll()
@@ -144,7 +139,7 @@ Public Class FileJobsTests
             Assert.DoesNotContain("* line 21", preview)
             Assert.True(Studio.UI(Function() Edit(fi).Readonly))
 
-            Studio.UIBegin(Sub() Raise(Edit(fi), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
+            Studio.UIBegin(Sub() Studio.Raise(Edit(fi), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
             Studio.Answer("Yes")
             Studio.WaitFor(Function() Edit(fi).Text = lines)
             Assert.True(Studio.UI(Function() fi.bFileLoadedCompletely And Not Edit(fi).Readonly))
@@ -292,7 +287,7 @@ Public Class FileJobsTests
             Studio.UI(Sub()
                           Edit(fi).Text = MPS
                           Box(fi).Select(MPS.IndexOf("obj"), 0)
-                          Raise(Edit(fi), "OnKeyUp", New KeyEventArgs(Keys.Right))
+                          Studio.Raise(Edit(fi), "OnKeyUp", New KeyEventArgs(Keys.Right))
                       End Sub)
             Assert.Equal("Line 3", Studio.UI(Function() m.SBPLine.Text))
             Assert.Equal("Col 4", Studio.UI(Function() m.SBPCol.Text))
@@ -314,7 +309,7 @@ Public Class FileJobsTests
             ' here: it is stopped, and its report is made on the studio's UI thread.
             Studio.UI(Sub() fi.DisableWatcher())
             File.WriteAllText(Path.ChangeExtension(f, ".mps"), "NAME changed")
-            Studio.UIBegin(Sub() GetType(FileSystemWatcher).GetMethod("OnChanged", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(w, New Object() {New FileSystemEventArgs(WatcherChangeTypes.Changed, Path.GetDirectoryName(f), w.Filter)}))
+            Studio.UIBegin(Sub() Studio.Raise(w, "OnChanged", New FileSystemEventArgs(WatcherChangeTypes.Changed, Path.GetDirectoryName(f), w.Filter)))
             Studio.Answer("Yes")
             Studio.WaitFor(Function() Edit(fi).Text = "NAME changed")
             Studio.UI(Sub() Edit(fi).Text = "NAME edited")

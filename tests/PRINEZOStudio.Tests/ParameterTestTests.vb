@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports PRINEZOStudio
 
 ''' <summary>
@@ -186,7 +185,7 @@ Public Class ParameterTestTests
                           Dim rp As ParamReportTabPage = m.ModelForm.m_fParamReportTabPage
                           Dim r As DataGridView = rp.DGVParamReport
                           ' The grid raises CellContentClick when a link is clicked.
-                          GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r, {New DataGridViewCellEventArgs(rp.colLPSol.Index, 0)})
+                          Studio.Raise(r, "OnCellContentClick", New DataGridViewCellEventArgs(rp.colLPSol.Index, 0))
                           Dim fi As CFileItem = DirectCast(m.colFileItems("Profile 1 LP Solution"), CFileItem)
                           Assert.Same(fi, fi.Owner.SelectedTab)
                           Assert.Equal(File.ReadAllText(DirectCast(m.colPRINEZOProfiles("Profile_1"), CPrinezoProfile).LPSFileName).Replace(vbCr, ""), fi.PrinezoSyntaxEdit.Text.Replace(vbCr, ""))

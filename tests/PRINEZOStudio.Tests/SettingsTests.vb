@@ -1,7 +1,6 @@
 Imports System.Linq
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 Imports PRINEZOStudio
 
 ''' <summary>Tools > Options and the settings in the registry, the command line, the update check.</summary>
@@ -128,7 +127,7 @@ Public Class SettingsTests
             End Using
             Studio.WaitFor(Function() m.m_sCmdLineFileName <> "")
             ' The window manager activates the running studio, which then opens the file.
-            Studio.UI(Sub() GetType(Form).GetMethod("OnActivated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {EventArgs.Empty}))
+            Studio.UI(Sub() Studio.Raise(m, "OnActivated", EventArgs.Empty))
             Assert.Equal(sFile, Studio.UI(Function() Helper.ActiveModel.GetModelFItem.sFileName))
         Finally
             Studio.UI(Sub()
@@ -209,14 +208,13 @@ Public Class SettingsTests
         File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
         Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
-        Dim click As MethodInfo = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
         Try
             Studio.UI(Sub()
                           Using a As New AboutForm, r As New ReportBugForm
                               a.Show(m)
                               r.Show(m)
-                              click.Invoke(a.LinkAMPL, {EventArgs.Empty})
-                              click.Invoke(r.LinkPeter, {EventArgs.Empty})
+                              Studio.Raise(a.LinkAMPL, "OnClick", EventArgs.Empty)
+                              Studio.Raise(r.LinkPeter, "OnClick", EventArgs.Empty)
                           End Using
                       End Sub)
             Studio.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 2)

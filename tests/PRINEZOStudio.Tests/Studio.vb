@@ -104,6 +104,12 @@ Friend Module Studio
         Assert.Equal(0, UI(Function() PRINEZOStudio.Helper.Models.Count))
     End Sub
 
+    ''' <summary>Raises an event of a control (or component) as the user's action would, through its
+    ''' protected On... method (OnDragDrop, OnMouseDown, ...).</summary>
+    Public Sub Raise(ByVal Target As Object, ByVal OnEvent As String, ByVal e As EventArgs)
+        Target.GetType.GetMethod(OnEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {e.GetType}, Nothing).Invoke(Target, New Object() {e})
+    End Sub
+
     ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
     Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
         Dim t As DateTime = Now.AddSeconds(Seconds)

@@ -25,7 +25,7 @@ Public Class WindowJobsTests
         Studio.UI(Sub() m.ModelForm.Activate())
         Assert.Equal("plan.mps", Studio.UI(Function() f.SBPFileName.Text))
         ' Ctrl+F4 in the model's editor closes the model through the studio's closing checks.
-        Studio.UI(Sub() Raise(m.ActiveFileItem.PrinezoSyntaxEdit, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.F4)))
+        Studio.UI(Sub() Studio.Raise(m.ActiveFileItem.PrinezoSyntaxEdit, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.F4)))
         Assert.Equal(0, Studio.UI(Function() Helper.Models.Count))
         Assert.Equal("", Studio.UI(Function() f.SBPFileName.Text))
         Assert.Same(d, Studio.UI(Function() f.sdManager.ActiveTabbedDocument))
@@ -57,9 +57,9 @@ Public Class WindowJobsTests
         data.SetData(DataFormats.FileDrop, New String() {dbg})
         data.SetData("FileNameW", dbg)
         Dim over As New DragEventArgs(data, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.None)
-        Studio.UI(Sub() Raise(f.PrinezoSyntaxEditOutput, "OnDragOver", over))
+        Studio.UI(Sub() Studio.Raise(f.PrinezoSyntaxEditOutput, "OnDragOver", over))
         Assert.Equal(DragDropEffects.Copy, over.Effect)
-        Studio.UI(Sub() Raise(f.PrinezoSyntaxEditOutput, "OnDragDrop", New DragEventArgs(data, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)))
+        Studio.UI(Sub() Studio.Raise(f.PrinezoSyntaxEditOutput, "OnDragDrop", New DragEventArgs(data, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)))
         Dim d As DebugFileForm = Studio.UI(Function() CType(f.sdManager.ActiveTabbedDocument, DebugFileForm))
         Assert.Equal(dbg, d.DebugFileName)
         Studio.UI(Sub() d.Close())
@@ -242,13 +242,13 @@ Public Class WindowJobsTests
     Private Sub DropTab(ByVal pane As PrinezoTabControl, ByVal tab As TabPage)
         Dim data As New DataObject(tab)
         Dim over As New DragEventArgs(data, 0, 10, 10, DragDropEffects.Move, DragDropEffects.None)
-        Raise(pane, "OnDragOver", over)
+        Studio.Raise(pane, "OnDragOver", over)
         Assert.Equal(DragDropEffects.Move, over.Effect)
-        Raise(pane, "OnDragDrop", New DragEventArgs(data, 0, 10, 10, DragDropEffects.Move, DragDropEffects.Move))
+        Studio.Raise(pane, "OnDragDrop", New DragEventArgs(data, 0, 10, 10, DragDropEffects.Move, DragDropEffects.Move))
     End Sub
 
     Private Sub ClickToolBar(ByVal b As ToolBarButton)
-        Studio.UI(Sub() Raise(f.ToolBarMain, "OnButtonClick", New ToolBarButtonClickEventArgs(b)))
+        Studio.UI(Sub() Studio.Raise(f.ToolBarMain, "OnButtonClick", New ToolBarButtonClickEventArgs(b)))
     End Sub
 
     Private Function OutputWindow() As DockControl
@@ -272,9 +272,4 @@ Public Class WindowJobsTests
         File.WriteAllText(p, "debug dump" & vbLf)
         Return p
     End Function
-
-    ' Raises a control's event the way WinForms does, through its protected On... method.
-    Private Shared Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
-        c.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType}, Nothing).Invoke(c, New Object() {e})
-    End Sub
 End Class
