@@ -240,37 +240,7 @@ namespace LanroVio
             List<string> a = Common(p, max, "lp.sol", (int)p["xmxtlp"]);
             a.Add("--nomip");
             SimplexOptions(p, a, true);
-            int rc;
-            j.Lp.Start();
-            string output = Glpsol.Run(exe, a, dir, l => Progress(j, l, p, max, m.ObjConst), j.Attach, out rc);
-            j.Lp.Stop();
-            o.Log.Append("---- glpsol, LP phase: glpsol ").Append(string.Join(" ", a.ToArray())).Append('\n').Append(output).Append('\n');
-            o.LpRan = true;
-            string sol = Path.Combine(dir, "lp.sol");
-            bool haveSol = rc == 0 && File.Exists(sol);
-            if (haveSol) ReadLpSolution(sol, m, o);
-            if (j.Stop)
-            {
-                o.Solver = PRINEZOSolverStatusTyp.LPOtherResourceLimitReached;
-                o.Message = "Optimization stopped by the user.";
-            }
-            else if (j.Limit.HasValue)
-            {
-                o.Solver = j.Limit.Value;
-                o.Message = j.LimitText;
-            }
-            else if (!haveSol)
-            {
-                o.Solver = PRINEZOSolverStatusTyp.LPGeneralError;
-                o.Message = "glpsol failed (exit code " + rc + "): " + Glpsol.LastLine(output);
-            }
-            else if (output.Contains("TIME LIMIT EXCEEDED"))
-            {
-                o.Solver = PRINEZOSolverStatusTyp.LPxmxtlpReached;
-                o.Message = "The LP time limit xmxtlp (" + p["xmxtlp"] + " minutes) was reached.";
-            }
-            else o.Solver = PRINEZOSolverStatusTyp.LPFinished;
-            if (o.Message.Length == 0 && o.Solution != PRINEZOSolutionStatusTyp.LPOptimalSolution) o.Message = Glpsol.LastLine(StatusLines(output));
+            Phase(j, m, p, exe, dir, max, o, a, false);
         }
 
         void SolveIp(Job j, LpModel m, Dictionary<string, object> p, string exe, string dir, bool max, Outcome o)
@@ -286,25 +256,41 @@ namespace LanroVio
             a.Add((int)p["xintop"] == 1 ? "--intopt" : "--nointopt");
             double gap = (double)p["xmipgp"];
             if (gap > 0) { a.Add("--mipgap"); a.Add(gap.ToString("R", CultureInfo.InvariantCulture)); }
+            Phase(j, m, p, exe, dir, max, o, a, true);
+        }
+
+        /// <summary>Runs glpsol with the arguments a for the LP phase or the IP phase, reads its
+        /// solution and sets the solver status and message of that phase.</summary>
+        void Phase(Job j, LpModel m, Dictionary<string, object> p, string exe, string dir, bool max, Outcome o, List<string> a, bool ip)
+        {
+            Stopwatch watch = ip ? j.Ip : j.Lp;
             int rc;
-            j.Ip.Start();
+            watch.Start();
             string output = Glpsol.Run(exe, a, dir, l => Progress(j, l, p, max, m.ObjConst), j.Attach, out rc);
-            j.Ip.Stop();
-            o.Log.Append("---- glpsol, IP phase: glpsol ").Append(string.Join(" ", a.ToArray())).Append('\n').Append(output).Append('\n');
-            o.IpRan = true;
-            string sol = Path.Combine(dir, "ip.sol");
+            watch.Stop();
+            o.Log.Append("---- glpsol, ").Append(ip ? "IP" : "LP").Append(" phase: glpsol ").Append(string.Join(" ", a.ToArray())).Append('\n').Append(output).Append('\n');
+            string sol = Path.Combine(dir, ip ? "ip.sol" : "lp.sol");
             bool haveSol = rc == 0 && File.Exists(sol);
-            o.Solution = PRINEZOSolutionStatusTyp.IPNoSolution;
-            if (haveSol) ReadIpSolution(sol, m, o);
             string incumbent = "";
-            if (!haveSol && j.Incumbent.HasValue)
+            if (ip)
             {
-                o.IpObj = j.Incumbent.Value;
-                incumbent = " The best integer solution found had the objective value " + LpModel.Num(o.IpObj) + "; its column values are not available.";
+                o.IpRan = true;
+                o.Solution = PRINEZOSolutionStatusTyp.IPNoSolution;
+                if (haveSol) ReadIpSolution(sol, m, o);
+                else if (j.Incumbent.HasValue)
+                {
+                    o.IpObj = j.Incumbent.Value;
+                    incumbent = " The best integer solution found had the objective value " + LpModel.Num(o.IpObj) + "; its column values are not available.";
+                }
+            }
+            else
+            {
+                o.LpRan = true;
+                if (haveSol) ReadLpSolution(sol, m, o);
             }
             if (j.Stop)
             {
-                o.Solver = PRINEZOSolverStatusTyp.IPOtherResourceLimitReached;
+                o.Solver = ip ? PRINEZOSolverStatusTyp.IPOtherResourceLimitReached : PRINEZOSolverStatusTyp.LPOtherResourceLimitReached;
                 o.Message = "Optimization stopped by the user." + incumbent;
             }
             else if (j.Limit.HasValue)
@@ -314,16 +300,17 @@ namespace LanroVio
             }
             else if (!haveSol)
             {
-                o.Solver = PRINEZOSolverStatusTyp.IPGeneralError;
+                o.Solver = ip ? PRINEZOSolverStatusTyp.IPGeneralError : PRINEZOSolverStatusTyp.LPGeneralError;
                 o.Message = "glpsol failed (exit code " + rc + "): " + Glpsol.LastLine(output);
             }
             else if (output.Contains("TIME LIMIT EXCEEDED"))
             {
-                o.Solver = PRINEZOSolverStatusTyp.IPxmxminReached;
-                o.Message = "The IP time limit xmxmin (" + p["xmxmin"] + " minutes) was reached.";
+                o.Solver = ip ? PRINEZOSolverStatusTyp.IPxmxminReached : PRINEZOSolverStatusTyp.LPxmxtlpReached;
+                string limit = ip ? "xmxmin" : "xmxtlp";
+                o.Message = "The " + (ip ? "IP" : "LP") + " time limit " + limit + " (" + p[limit] + " minutes) was reached.";
             }
-            else o.Solver = PRINEZOSolverStatusTyp.IPFinished;
-            if (o.Message.Length == 0 && o.Solution != PRINEZOSolutionStatusTyp.IPOptimalSolution) o.Message = Glpsol.LastLine(StatusLines(output));
+            else o.Solver = ip ? PRINEZOSolverStatusTyp.IPFinished : PRINEZOSolverStatusTyp.LPFinished;
+            if (o.Message.Length == 0 && o.Solution != (ip ? PRINEZOSolutionStatusTyp.IPOptimalSolution : PRINEZOSolutionStatusTyp.LPOptimalSolution)) o.Message = Glpsol.LastLine(StatusLines(output));
         }
 
         /// <summary>glpsol's status lines (upper-case sentences such as "LP HAS NO PRIMAL FEASIBLE SOLUTION").</summary>
