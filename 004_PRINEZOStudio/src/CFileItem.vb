@@ -18,7 +18,8 @@ Public Class CFileItem
     Public sSuffix As String
     Private bIsModelFile As Boolean = False
     Private bDoProcessEscape As Boolean = False
-    Private WithEvents Watcher As New FileSystemWatcher
+    ''' <summary>Raises its events on the main window's thread, where the studio's questions and loads run.</summary>
+    Private WithEvents Watcher As New FileSystemWatcher With {.SynchronizingObject = Helper.fMainForm}
     Private m_bBindToDefaultProfile As Boolean = True
     Friend fModelForm As ModelForm
 

@@ -298,18 +298,24 @@ Public Class FileJobsTests
 
     <Fact>
     Public Sub AFileChangedOutsideTheStudioIsReloadedAndLaterEditsMarkTheModelUnsaved()
-        Dim f As String = SavedModel(MPS)
+        Dim f As String = SavedModel(String.Join(vbLf, Enumerable.Repeat(MPS, 10)))
         Try
             Studio.UI(Sub() m.OpenFileOrNewModel(f))
             Dim fi As CFileItem = Active().GetModelFItem
+            Studio.UI(Sub() Edit(fi).MoveToLine(39))
             Dim w As FileSystemWatcher = CType(GetType(CFileItem).GetProperty("Watcher", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(fi), FileSystemWatcher)
             Assert.True(w.EnableRaisingEvents)
             Assert.Equal(Path.GetFileName(Path.ChangeExtension(f, ".mps")), w.Filter)
-            ' The watcher asks on a thread of its own, where Mono's dialogs can't be answered from
-            ' here: it is stopped, and its report is made on the studio's UI thread.
+            ' One save can bring several reports, each on a thread of the watcher's: here two, with the
+            ' view at the end of the text; the watcher itself is stopped, so that no more come. Both
+            ' questions are answered, the one on top first.
             Studio.UI(Sub() fi.DisableWatcher())
             File.WriteAllText(Path.ChangeExtension(f, ".mps"), "NAME changed")
-            Studio.UIBegin(Sub() Studio.Raise(w, "OnChanged", New FileSystemEventArgs(WatcherChangeTypes.Changed, Path.GetDirectoryName(f), w.Filter)))
+            For i As Integer = 1 To 2
+                Threading.Tasks.Task.Run(Sub() Studio.Raise(w, "OnChanged", New FileSystemEventArgs(WatcherChangeTypes.Changed, Path.GetDirectoryName(f), w.Filter)))
+            Next
+            Studio.WaitFor(Function() Application.OpenForms.Cast(Of Form).Count(Function(d) d.Modal AndAlso d.Visible) = 2)
+            Studio.Answer("Yes")
             Studio.Answer("Yes")
             Studio.WaitFor(Function() Edit(fi).Text = "NAME changed")
             Studio.UI(Sub() Edit(fi).Text = "NAME edited")

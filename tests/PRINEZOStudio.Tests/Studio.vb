@@ -63,13 +63,14 @@ Friend Module Studio
     End Sub
 
     ''' <summary>
-    ''' Waits for a modal dialog of the studio's UI thread (a message box or a file dialog),
-    ''' types FileName into a file dialog, clicks the button named and returns the dialog's title.
+    ''' Waits for a modal dialog of the studio's UI thread (a message box or a file dialog), the
+    ''' one on top, types FileName into a file dialog, clicks the button named and returns the
+    ''' dialog's title.
     ''' </summary>
     Public Function Answer(ByVal Button As String, Optional ByVal FileName As String = Nothing) As String
         Dim dlg As Form = Nothing
         WaitFor(Function()
-                    dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                    dlg = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
                     Return dlg IsNot Nothing
                 End Function)
         Dim title As String = UI(Function()

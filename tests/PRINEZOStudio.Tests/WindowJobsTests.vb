@@ -44,7 +44,15 @@ Public Class WindowJobsTests
 
     <Fact>
     Public Sub ClearOutputWindowEmptiesItToReady()
-        Studio.UI(Sub() Helper.OutputWriteLn("Something to clear"))
+        ' More lines than the window shows, the last ones selected, as a user leaves them after copying.
+        Studio.UI(Sub()
+                      For i As Integer = 1 To 40
+                          Helper.OutputWriteLn("Something to clear")
+                      Next
+                      f.PrinezoSyntaxEditOutput.Focus()
+                      Dim box As RichTextBox = CType(f.PrinezoSyntaxEditOutput.Controls(0), RichTextBox)
+                      box.Select(box.TextLength - 40, 40)
+                  End Sub)
         Studio.UI(Sub() f.MIClearOutputWindow.PerformClick())
         Assert.Equal("Ready.", Studio.Output().TrimEnd())
     End Sub
