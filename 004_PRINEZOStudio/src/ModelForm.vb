@@ -748,6 +748,10 @@ CFilItemFound:
             DlgChangeTabTitle.TxtBoxTabTitle.Text = ActivePrinezoTabCtrl.SelectedTab.Text
             If DlgChangeTabTitle.ShowDialog = Windows.Forms.DialogResult.OK Then
 
+                'A title in use by another tab goes to the Catch while the tab is still in the collection
+                Dim sNewTitle As String = DlgChangeTabTitle.TxtBoxTabTitle.Text.Trim
+                If Me.m_cModel.colFileItems.Contains(sNewTitle) AndAlso Me.m_cModel.colFileItems(sNewTitle) IsNot ActivePrinezoTabCtrl.SelectedTab Then Throw New ArgumentException(sNewTitle)
+
                 'Remove tab from collection
                 Me.m_cModel.colFileItems.Remove(ActivePrinezoTabCtrl.SelectedTab.Text)
 

@@ -175,22 +175,21 @@ Public Class WindowJobsTests
     End Sub
 
     <Fact>
-    Public Sub ChangeDescriptionRenamesTheTab()
+    Public Sub ChangeDescriptionRenamesTheTab_ANameInUseIsRefusedWithTheTabKept()
         Dim dir As String = Studio.NewFolder()
         Dim m As CModel = NewModel(f.MINewModelAMPL)
         Dim mf As ModelForm = m.ModelForm
         Studio.UI(Sub() m.m_sFileNameModel = Path.Combine(dir, "plan.msm"))
         AddDataTab(mf)
-        ' The dialog is modal: it is started on the studio's thread and answered from here.
-        Studio.Main.BeginInvoke(New Action(Sub() TabMenu(mf, 1, mf.TSMItemChangeTabTitle)))
-        Dim dlg As DlgChangeTabTitle = Studio.UI(Function() PRINEZOStudio.My.MyProject.Forms.DlgChangeTabTitle)
-        Studio.WaitFor(Function() dlg.Visible)
-        Studio.UI(Sub()
-                      dlg.TxtBoxTabTitle.Text = "Prices"
-                      dlg.OK_Button.PerformClick()
-                  End Sub)
+        AddDataTab(mf)
+        Dim data1 As TabPage = Studio.UI(Function() mf.TabCtrlModel1.TabPages(1))
+        ChangeDescription(mf, "Data2")
+        Studio.Answer("OK")
+        Assert.Equal("Data1", Studio.UI(Function() data1.Text))
+        Assert.Same(data1, Studio.UI(Function() m.colFileItems("Data1")))
+        ChangeDescription(mf, "Prices")
         Studio.WaitFor(Function() TabTexts(mf)(1) = "Prices")
-        Assert.True(Studio.UI(Function() m.colFileItems.Contains("Prices")))
+        Assert.True(Studio.UI(Function() m.colFileItems.Contains("Prices") And Not m.colFileItems.Contains("Data1")))
         Assert.Contains("descr=""Prices""", File.ReadAllText(Path.Combine(dir, "plan.msm")))
         Studio.CloseAll()
     End Sub
@@ -235,6 +234,18 @@ Public Class WindowJobsTests
                       mf.CtxtMenuStripPrinezoTCtrl.Show(mf.TabCtrlModel1, New Drawing.Point(5, 5))
                       item.PerformClick()
                       mf.CtxtMenuStripPrinezoTCtrl.Close()
+                  End Sub)
+    End Sub
+
+    ' Change Description on the first data tab: the dialog is modal, so it is started on the
+    ' studio's thread and answered from here.
+    Private Sub ChangeDescription(ByVal mf As ModelForm, ByVal Title As String)
+        Studio.UIBegin(Sub() TabMenu(mf, 1, mf.TSMItemChangeTabTitle))
+        Dim dlg As DlgChangeTabTitle = Studio.UI(Function() PRINEZOStudio.My.MyProject.Forms.DlgChangeTabTitle)
+        Studio.WaitFor(Function() dlg.Visible)
+        Studio.UI(Sub()
+                      dlg.TxtBoxTabTitle.Text = Title
+                      dlg.OK_Button.PerformClick()
                   End Sub)
     End Sub
 
