@@ -1174,10 +1174,10 @@ Public Class CModel
             Exit Function
         End If
         m_sModelName = Path.GetFileNameWithoutExtension(Path.GetFileName(m_sFileNameModel))
-        sPath = Path.GetDirectoryName(m_sFileNameModel).ToLower & "\"
+        sPath = Path.GetDirectoryName(m_sFileNameModel) & "\"
         ' With separate directories on, a new project gets its own folder named after the model
         ' unless it already sits in one. Example: "C:\Work\diet.msm" becomes
-        ' "c:\work\diet\diet.msm", because the directory part was lowercased above.
+        ' "C:\Work\diet\diet.msm".
         If Not File.Exists(m_sFileNameModel) And Not sPath.EndsWith(m_sModelName & "\", True, Nothing) Then
             If fMainForm.m_bSepDirs Then
                 sPath = sPath & m_sModelName & "\"

@@ -182,6 +182,25 @@ Public Class FileJobsTests
     End Sub
 
     <Fact>
+    Public Sub SaveModelAsWithSeparateDirectoriesPutsTheModelInItsOwnFolderInTheOneChosen()
+        Dim dir As String = Path.Combine(Studio.NewFolder, "Work")
+        Directory.CreateDirectory(dir)
+        Dim sepDirs As Boolean = Studio.UI(Function() m.m_bSepDirs)
+        Try
+            Studio.UI(Sub() m.m_bSepDirs = True)
+            Studio.UI(Sub() m.MINewModelAMPL.PerformClick())
+            Studio.UI(Sub() Edit(Helper.ActiveModel.GetModelFItem).Text = "var x;")
+            Studio.UIBegin(Sub() m.MISaveModelAs.PerformClick())
+            Studio.Answer("Save", Path.Combine(dir, "transp.msm"))
+            Studio.WaitFor(Function() Studio.Output().Contains("transp written to file"))
+            Assert.Equal("var x;", File.ReadAllText(Path.Combine(dir, "transp", "transp.mod")))
+        Finally
+            Studio.UI(Sub() m.m_bSepDirs = sepDirs)
+            Studio.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SaveFileAndSaveFileAsWriteTheActiveFile()
         Dim dir As String = Studio.NewFolder
         Dim f As String = Write(dir, "f.mps", MPS)
