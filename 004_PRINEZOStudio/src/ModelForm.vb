@@ -409,6 +409,9 @@ CFilItemFound:
             ' for the new horizontal split.
             If m_bVSplitOn = True Then SplitVert_Click()
             TabCtrlModel1.Height = iCMHalfHeigth()
+            ' The splitter keeps its thickness of 4 whichever way it is docked: Mono's Splitter
+            ' keeps its old size when its Dock changes, so the thickness is set first.
+            Splitter3To4.Height = 4
             Splitter3To4.Dock = DockStyle.Top
             Splitter3To4.BringToFront()
             Splitter3To4.Show()
@@ -458,6 +461,7 @@ CFilItemFound:
                 TabCtrlModel1.Width = iCMHalfWidth()
             End If
             TabCtrlModel1.Dock = DockStyle.Left
+            Splitter3To4.Width = 4
             Splitter3To4.Dock = DockStyle.Left
             Splitter3To4.BringToFront()
             Splitter3To4.Show()

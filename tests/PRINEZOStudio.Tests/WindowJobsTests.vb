@@ -135,10 +135,20 @@ Public Class WindowJobsTests
         Studio.UI(Sub() DropTab(mf.TabCtrlModel2, data))
         Assert.Same(mf.TabCtrlModel2, Studio.UI(Function() data.Parent))
         Assert.False(Studio.UI(Function() mf.TabCtrlModel2.TabPages.Contains(mf.TabCtrlModel2.TabPageEmpty)))
-        ' Horizontal takes over from vertical and keeps the panes; pressed again, the tabs gather.
+        ' Horizontal takes over from vertical and keeps the panes, the lower one below a thin
+        ' splitter; vertical again and horizontal again; pressed again, the tabs gather.
         ClickToolBar(f.ToolBarButtonSplitHor)
         Assert.True(Studio.UI(Function() mf.m_bHSplitOn And Not mf.m_bVSplitOn And f.ToolBarButtonSplitHor.Pushed And Not f.ToolBarButtonSplitVert.Pushed))
         Assert.Same(mf.TabCtrlModel2, Studio.UI(Function() data.Parent))
+        Dim below As Drawing.Rectangle = Studio.UI(Function() New Drawing.Rectangle(0, mf.TabCtrlModel1.Height + 4, mf.PanelCommon.Width, mf.PanelCommon.Height - mf.TabCtrlModel1.Height - 4))
+        Assert.Equal(below, Studio.UI(Function() mf.TabCtrlModel2.Bounds))
+        ClickToolBar(f.ToolBarButtonSplitVert)
+        Dim beside As Drawing.Rectangle = Studio.UI(Function() New Drawing.Rectangle(mf.TabCtrlModel1.Width + 4, 0, mf.PanelCommon.Width - mf.TabCtrlModel1.Width - 4, mf.PanelCommon.Height))
+        Assert.Equal(beside, Studio.UI(Function() mf.TabCtrlModel2.Bounds))
+        ClickToolBar(f.ToolBarButtonSplitHor)
+        Studio.UI(Sub() DropTab(mf.TabCtrlModel1, data))
+        Assert.Same(mf.TabCtrlModel1, Studio.UI(Function() data.Parent))
+        Studio.UI(Sub() DropTab(mf.TabCtrlModel2, data))
         ClickToolBar(f.ToolBarButtonSplitHor)
         Assert.Same(mf.TabCtrlModel1, Studio.UI(Function() data.Parent))
         Assert.False(Studio.UI(Function() mf.m_bHSplitOn Or f.ToolBarButtonSplitHor.Pushed))
