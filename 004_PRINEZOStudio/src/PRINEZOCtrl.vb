@@ -49,6 +49,10 @@ Namespace CustomDataTypes
                     PWinCtrlRemainsVisible = False
             End Select
             Controls.Add(ParamWinControl)
+            ' A click into the control, or the focus coming to it, makes its cell the grid's current
+            ' cell, which the grid's menu acts on.
+            AddHandler ParamWinControl.MouseDown, AddressOf MakeCellCurrent
+            AddHandler ParamWinControl.Enter, AddressOf MakeCellCurrent
             Grid.Controls.Add(Me)
             ValueChanged(Me, EventArgs.Empty)
         End Sub
@@ -84,6 +88,10 @@ Namespace CustomDataTypes
 
         Public Sub DockParamWinControl()
             ParamWinControl.Dock = DockStyle.Fill
+        End Sub
+
+        Private Sub MakeCellCurrent(ByVal sender As Object, ByVal e As EventArgs)
+            m_Grid.CurrentCell = m_Grid.Item(m_iColumnIndex, m_iRowIndex)
         End Sub
 
         Private Sub ValueChanged(ByVal sender As Object, ByVal e As EventArgs)

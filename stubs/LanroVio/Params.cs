@@ -131,8 +131,8 @@ namespace LanroVio
             D("xzlbnd", 0, double.MinValue, double.MaxValue, 5, 0, "Result: lower bound of the waiting nodes.");
             D("xzubnd", 0, double.MinValue, double.MaxValue, 5, 0, "Result: upper bound of the waiting nodes.");
             D("xiptim", 0, 0, double.MaxValue, 5, 0, "Result: time of the IP phase in seconds.");
-            D("xsipti", 0, 0, double.MaxValue, 5, 0, "Result: time in the IP phase when the best integer solution was found, in seconds.");
-            D("xctime", 0, 0, double.MaxValue, 5, 0, "Result: total time of the optimization in seconds.");
+            D("xsipti", 0, 0, double.MaxValue, 5, 0, "Result: time in the IP phase when the best integer solution was found, in minutes.");
+            D("xctime", 0, 0, double.MaxValue, 5, 0, "Result: total time of the optimization in minutes.");
         }
 
         readonly object gate = new object();

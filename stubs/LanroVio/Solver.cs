@@ -119,12 +119,18 @@ namespace LanroVio
             if (j == null) return;
             prm.Put("xlptim", Secs(j.Lp));
             prm.Put("xiptim", Secs(j.Ip));
-            prm.Put("xctime", Secs(j.Total));
+            prm.Put("xctime", Mins(j.Total));
         }
 
         static double Secs(Stopwatch w)
         {
             return Math.Round(w.Elapsed.TotalSeconds, 2);
+        }
+
+        /// <summary>xsipti and xctime are in minutes, as the studio's report reads them.</summary>
+        static double Mins(Stopwatch w)
+        {
+            return Math.Round(w.Elapsed.TotalMinutes, 4);
         }
 
         // ================================================================ the run
@@ -177,7 +183,7 @@ namespace LanroVio
             j.Total.Stop();
             prm.Put("xlptim", Secs(j.Lp));
             prm.Put("xiptim", Secs(j.Ip));
-            prm.Put("xctime", Secs(j.Total));
+            prm.Put("xctime", Mins(j.Total));
             if (o.LpRan) prm.Put("xlpfun", o.LpObj);
             if (o.IpRan && o.IpX != null) prm.Put("xipfun", o.IpObj);
 
@@ -278,10 +284,7 @@ namespace LanroVio
                 o.Solution = PRINEZOSolutionStatusTyp.IPNoSolution;
                 if (haveSol) ReadIpSolution(sol, m, o);
                 else if (j.Incumbent.HasValue)
-                {
-                    o.IpObj = j.Incumbent.Value;
-                    incumbent = " The best integer solution found had the objective value " + LpModel.Num(o.IpObj) + "; its column values are not available.";
-                }
+                    incumbent = " The best integer solution found had the objective value " + LpModel.Num(j.Incumbent.Value) + "; glpsol was ended before it gave its column values, so no IP solution is reported.";
             }
             else
             {
@@ -426,7 +429,7 @@ namespace LanroVio
                 if (double.TryParse(m.Groups["obj"].Value, NumberStyles.Float, ic, out v)) prm.Put("xlpfun", v + c);
                 prm.Put("xnif", m.Groups["feas"].Value.Contains("*") || !m.Groups["nif"].Success ? 0 : int.Parse(m.Groups["nif"].Value, ic));
                 prm.Put("xlptim", Secs(j.Lp));
-                prm.Put("xctime", Secs(j.Total));
+                prm.Put("xctime", Mins(j.Total));
                 Check(j, it, (int)p["xmiter"], PRINEZOSolverStatusTyp.LPxmiterReached, "The LP iteration limit xmiter");
                 Check(j, it, (int)p["xfrite"], PRINEZOSolverStatusTyp.LPxfriteReached, "The LP break after xfrite");
                 return;
@@ -454,7 +457,7 @@ namespace LanroVio
             int nodes = int.Parse(m.Groups["a"].Value, ic) + int.Parse(m.Groups["b"].Value, ic);
             prm.Put("xnodes", nodes);
             prm.Put("xiptim", Secs(j.Ip));
-            prm.Put("xctime", Secs(j.Total));
+            prm.Put("xctime", Mins(j.Total));
             Check(j, nodes, (int)p["xmxnod"], PRINEZOSolverStatusTyp.IPxmxnodReached, "The IP node limit xmxnod");
             Check(j, nodes, (int)p["xfrnds"], PRINEZOSolverStatusTyp.IPxfrndsReached, "The IP break after xfrnds");
         }
@@ -466,7 +469,7 @@ namespace LanroVio
             j.IntSolutions++;
             prm.Put("xipfun", v);
             prm.Put("xnints", j.IntSolutions);
-            prm.Put("xsipti", Secs(j.Ip));
+            prm.Put("xsipti", Mins(j.Ip));
         }
 
         static void Check(Job j, int count, int limit, PRINEZOSolverStatusTyp status, string what)
@@ -513,7 +516,6 @@ namespace LanroVio
             double[] x = ipSol ? o.IpX : o.LpX;
             if (x == null)
             {
-                if (ipSol && o.IpRan && o.IpX == null && o.IpObj != 0) sb.AppendFormat(CultureInfo.InvariantCulture, "{0,-28} {1}\n", "Best IP objective value:", G(o.IpObj));
                 sb.Append("\nNo solution values are available.\n");
                 return sb.ToString();
             }
@@ -611,7 +613,7 @@ namespace LanroVio
                     o.Message = "The model has no solve statement; nothing was solved.";
                 }
                 if (o.Message.Length == 0 && o.Solution != PRINEZOSolutionStatusTyp.LPOptimalSolution) o.Message = Glpsol.LastLine(StatusLines(output));
-                prm.Put("xctime", Math.Round(w.Elapsed.TotalSeconds, 2));
+                prm.Put("xctime", Mins(w));
                 if (o.LpRan) { prm.Put("xlpfun", o.LpObj); prm.Put("xlptim", Math.Round(w.Elapsed.TotalSeconds, 2)); }
                 if (o.IpRan) { prm.Put("xipfun", o.IpObj); prm.Put("xiptim", Math.Round(w.Elapsed.TotalSeconds, 2)); }
                 WriteSolutionFiles(m, p, max, m.HasIntegers, o);

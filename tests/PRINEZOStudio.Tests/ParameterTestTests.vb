@@ -119,6 +119,38 @@ Public Class ParameterTestTests
     End Sub
 
     <Fact>
+    Public Sub TheGridMenuActsOnTheValueControlRightClicked()
+        Dim m As CModel = OpenModel()
+        Try
+            Studio.UI(Sub()
+                          Dim g As PrinezoProfileDGVEditor = Grid(m)
+                          Choose(g, 0, "xlpmth")
+                          Choose(g, 1, "xscale")
+                          g.CurrentCell = g.Item(1, 1)
+                          ' Remove Selected Value from the third xlpmth combo box: that value and its emptied
+                          ' column go, xscale's values stay.
+                          RightClickMenu(g, Ctrl(g, 3, 0).ParamWinControl, g.TSMIRemValCol)
+                          Assert.Equal(3, g.ColumnCount)
+                          Assert.Equal({"0", "1"}, {1, 2}.Select(Function(c) CStr(g.Item(c, 0).Tag)))
+                          Assert.Equal({"1", "0"}, {1, 2}.Select(Function(c) CStr(g.Item(c, 1).Tag)))
+                          ' Remove Parameter from xscale's check box empties its row, not xlpmth's.
+                          RightClickMenu(g, Ctrl(g, 2, 1).ParamWinControl, g.TSMIRemParam)
+                          Assert.Equal({"xlpmth", ""}, {0, 1}.Select(Function(r) CStr(g.Item(0, r).Value)))
+                      End Sub)
+        Finally
+            Studio.CloseModel(m)
+        End Try
+    End Sub
+
+    ''' <summary>A right-click on a value control opens the grid's menu there; then the item is clicked.</summary>
+    Private Sub RightClickMenu(ByVal g As PrinezoProfileDGVEditor, ByVal c As Control, ByVal item As ToolStripMenuItem)
+        Studio.Raise(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+        g.CMSDgvEditor.Show(c, New Drawing.Point(5, 5))
+        item.PerformClick()
+        g.CMSDgvEditor.Close()
+    End Sub
+
+    <Fact>
     Public Sub EachCombinationOfValuesBecomesAProfile()
         Dim m As CModel = OpenModel()
         Try
