@@ -614,8 +614,8 @@ namespace LanroVio
                 }
                 if (o.Message.Length == 0 && o.Solution != PRINEZOSolutionStatusTyp.LPOptimalSolution) o.Message = Glpsol.LastLine(StatusLines(output));
                 prm.Put("xctime", Mins(w));
-                if (o.LpRan) { prm.Put("xlpfun", o.LpObj); prm.Put("xlptim", Math.Round(w.Elapsed.TotalSeconds, 2)); }
-                if (o.IpRan) { prm.Put("xipfun", o.IpObj); prm.Put("xiptim", Math.Round(w.Elapsed.TotalSeconds, 2)); }
+                if (o.LpRan) { prm.Put("xlpfun", o.LpObj); prm.Put("xlptim", Secs(w)); }
+                if (o.IpRan) { prm.Put("xipfun", o.IpObj); prm.Put("xiptim", Secs(w)); }
                 WriteSolutionFiles(m, p, max, m.HasIntegers, o);
                 lock (sync)
                 {
