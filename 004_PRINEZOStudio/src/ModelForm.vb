@@ -376,7 +376,8 @@ CFilItemFound:
 
         Dim CurrSel As PrinezoTabPage
 
-        For Each CurrSel In TabCtrlModel2.TabPages
+        ' The loop goes over a copy: each move takes a page out of TabCtrlModel2.TabPages.
+        For Each CurrSel In New ArrayList(TabCtrlModel2.TabPages)
             ' TabPageEmpty always stays in TabCtrlModel2. Owner is updated along with the move.
             If CurrSel IsNot TabCtrlModel2.TabPageEmpty Then
                 CurrSel.Owner = TabCtrlModel1

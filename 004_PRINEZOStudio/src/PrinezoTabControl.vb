@@ -126,6 +126,11 @@ Public Class PrinezoTabControl
             If Me.m_Owner.m_cModel.ModelType <> eModelTypes.eiAMPL And Me.m_Owner.m_cModel.ModelType <> eModelTypes.eiMPL Then ContextMenuStrip = Nothing
         End If
     End Sub
+    Private Sub PrinezoTabCtrl_Invalidated(ByVal sender As Object, ByVal e As InvalidateEventArgs) Handles Me.Invalidated
+        ' Mono's Remove leaves no page selected once ControlRemoved has added the placeholder; it
+        ' then invalidates the control, and the placeholder is selected here so that it shows.
+        If SelectedIndex = -1 And TabCount > 0 Then SelectedIndex = 0
+    End Sub
     Public Function TabCtrlContainsEmptyPage(ByVal TabCtrl As TabControl) As PrinezoTabPage
         For Each ATab As PrinezoTabPage In TabCtrl.TabPages
             ' The comparison is always against this control's placeholder, even when another

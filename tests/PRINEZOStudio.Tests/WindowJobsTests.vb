@@ -127,9 +127,11 @@ Public Class WindowJobsTests
         Dim mf As ModelForm = m.ModelForm
         Studio.UI(Sub() mf.TabCtrlModel1.Focus())
         Studio.UI(Sub() mf.TSMItemAddNewDataFile.PerformClick())
+        AddDataTab(mf)
         ClickToolBar(f.ToolBarButtonSplitVert)
         Assert.True(Studio.UI(Function() mf.m_bVSplitOn And f.ToolBarButtonSplitVert.Pushed And mf.TabCtrlModel2.Visible))
-        Assert.True(Studio.UI(Function() mf.TabCtrlModel2.TabPages.Contains(mf.TabCtrlModel2.TabPageEmpty)))
+        ' The new pane shows its placeholder.
+        Assert.Same(Studio.UI(Function() mf.TabCtrlModel2.TabPageEmpty), Studio.UI(Function() mf.TabCtrlModel2.SelectedTab))
         ' The data tab dragged from the left pane into the right one.
         Dim data As CFileItem = Studio.UI(Function() CType(mf.TabCtrlModel1.TabPages(1), CFileItem))
         Studio.UI(Sub() DropTab(mf.TabCtrlModel2, data))
@@ -148,9 +150,13 @@ Public Class WindowJobsTests
         ClickToolBar(f.ToolBarButtonSplitHor)
         Studio.UI(Sub() DropTab(mf.TabCtrlModel1, data))
         Assert.Same(mf.TabCtrlModel1, Studio.UI(Function() data.Parent))
+        ' A pane whose last tab was dragged out shows its placeholder again.
+        Assert.Same(Studio.UI(Function() mf.TabCtrlModel2.TabPageEmpty), Studio.UI(Function() mf.TabCtrlModel2.SelectedTab))
+        ' Both data tabs in the lower pane: the button gathers every one of them.
         Studio.UI(Sub() DropTab(mf.TabCtrlModel2, data))
+        Studio.UI(Sub() DropTab(mf.TabCtrlModel2, mf.TabCtrlModel1.TabPages(1)))
         ClickToolBar(f.ToolBarButtonSplitHor)
-        Assert.Same(mf.TabCtrlModel1, Studio.UI(Function() data.Parent))
+        Assert.Equal(New String() {"Model", "Data1", "Data2"}, Studio.UI(Function() TabTexts(mf)))
         Assert.False(Studio.UI(Function() mf.m_bHSplitOn Or f.ToolBarButtonSplitHor.Pushed))
         Studio.CloseAll()
     End Sub
