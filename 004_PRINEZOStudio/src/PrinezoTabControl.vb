@@ -270,7 +270,9 @@ Public Class PrinezoTabPage
             Else
                 m_TabVisible = False
                 ' Removing the last page raises ControlRemoved, which shows the placeholder. Owner
-                ' is kept so the page can be shown again.
+                ' is kept so the page can be shown again. Focus leaves the page first: Mono moves
+                ' it out of a removed page while the selected index still counts that page.
+                If ContainsFocus Then m_Owner.Focus()
                 m_Owner.Controls.Remove(Me)
             End If
         End If

@@ -155,6 +155,31 @@ end;
     End Sub
 
     <Fact>
+    Public Sub OptimizeAgainWithAResultTabActiveAndClickedIntoShowsTheNewResultsThere()
+        Dim model As CModel = Open("ip.mps", IPModel)
+        Try
+            Optimize(model)
+            Dim b As Double = 7.5
+            For Each t As eFileTypes In {eFileTypes.eiSTA, eFileTypes.eiMSS, eFileTypes.eiLPS, eFileTypes.eiIPS}
+                ' The first right-hand side changed (the LP optimum is -(2 b + 6.5)), then a click
+                ' into the result tab's text.
+                b += 1
+                Dim fi As CFileItem = Studio.UI(Function() model.GetFIFromFIType(t))
+                Studio.UI(Sub()
+                              model.GetModelFItem().PrinezoSyntaxEdit.Text = IPModel.Replace("LIM1 7.5", "LIM1 " & b)
+                              model.ModelForm.SelectPrinezoTab(fi)
+                              fi.PrinezoSyntaxEdit.Focus()
+                          End Sub)
+                Optimize(model)
+                Assert.Contains("LP objective function value:   " & -(2 * b + 6.5), Tab(model, eFileTypes.eiMSS))
+                Assert.Equal(File.ReadAllText(fi.sFileName), Tab(model, t))
+            Next
+        Finally
+            Close(model)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnMPLModelKeepsItsSenseAndAnInfeasibleSummaryStopsAtTheStatus()
         Dim model As CModel = Open("prodm.mpl", MPLModel)
         Try
