@@ -1109,8 +1109,8 @@ Public Class CModel
                     File.Copy(m_sFileNamePRO, m_sFileNamePROTemp, True)
                 Catch exc As Exception
                     MsgBox("I/O error while reading profile. Using standard settings instead!" & vbCrLf & "System message: " & exc.Message, MsgBoxStyle.Critical)
-                    CreateTempProfile()
                     File.Copy(m_sFileNamePROTemp, m_sFileNamePRO, True)
+                    CreateTempProfile()
                 End Try
 
                 OutputWriteLn("Model " & m_sModelName & " read from file " & m_sFileNameModel)

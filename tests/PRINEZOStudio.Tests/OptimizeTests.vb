@@ -180,6 +180,26 @@ end;
     End Sub
 
     <Fact>
+    Public Sub AModelOpenedWithoutItsProfileOptimizesWithTheStandardSettingsWrittenBack()
+        Dim model As CModel = Open("ip.mps", IPModel)
+        Dim msm As String = Studio.UI(Function() model.m_sFileNameModel)
+        Studio.UI(Sub() model.SaveModel(False))
+        Close(model)
+        File.Delete(Path.ChangeExtension(msm, ".pro"))
+        Studio.UIBegin(Sub() m.OpenFileOrNewModel(msm))
+        Studio.Answer("OK")
+        Studio.WaitFor(Function() Helper.Models.Count > 0)
+        model = Studio.UI(Function() Helper.ActiveModel)
+        Try
+            Assert.True(File.Exists(Path.ChangeExtension(msm, ".pro")))
+            Assert.Contains("Optimal IP solution found!", Optimize(model))
+            Assert.Contains("IP objective function value:   -19", Tab(model, eFileTypes.eiMSS))
+        Finally
+            Close(model)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnMPLModelKeepsItsSenseAndAnInfeasibleSummaryStopsAtTheStatus()
         Dim model As CModel = Open("prodm.mpl", MPLModel)
         Try
