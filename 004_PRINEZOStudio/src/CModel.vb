@@ -214,7 +214,7 @@ Public Class CModel
         For Each m_fiTmp In colFileItems
             m_fiTmp.DisableWatcher()
             If Not File.Exists(m_fiTmp.sFileName) Then
-                RemoveFIOfFIType(m_fiTmp.eiFileType)
+                colFileItems.Remove(m_fiTmp.Text)
             End If
         Next
         If Not m_sFileNameModel Is Nothing Then

@@ -174,8 +174,19 @@ Public Class FileJobsTests
             Studio.CloseAll()
 
             Studio.UI(Sub() m.OpenFileOrNewModel(Path.Combine(dir, "saved.msm")))
-            Dim tabs = Studio.UI(Function() Helper.ActiveModel.ModelForm.TabCtrlModel1.TabPages.OfType(Of CFileItem).Select(Function(t) t.Text & "=" & Edit(t).Text).ToArray())
-            Assert.Equal({"Model=var y;", "prices=param p := 3;"}, tabs)
+            Dim tabs = Function() Studio.UI(Function() Helper.ActiveModel.ModelForm.TabCtrlModel1.TabPages.OfType(Of CFileItem).Select(Function(t) t.Text & "=" & Edit(t).Text).ToArray())
+            Assert.Equal({"Model=var y;", "prices=param p := 3;"}, tabs())
+
+            ' A new data file left unsaved at Close Model is dropped from the model; the saved one stays.
+            Studio.UI(Sub()
+                          Helper.ActiveModel.ModelForm.TabCtrlModel1.Focus()
+                          Helper.ActiveModel.ModelForm.TSMItemAddNewDataFile.PerformClick()
+                      End Sub)
+            Studio.UIBegin(Sub() m.MICloseModel.PerformClick())
+            Studio.Answer("No")
+            Studio.WaitFor(Function() Helper.Models.Count = 0)
+            Studio.UI(Sub() m.OpenFileOrNewModel(Path.Combine(dir, "saved.msm")))
+            Assert.Equal({"Model=var y;", "prices=param p := 3;"}, tabs())
         Finally
             Studio.CloseAll()
         End Try
