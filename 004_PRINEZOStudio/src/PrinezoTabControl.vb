@@ -106,9 +106,11 @@ Public Class PrinezoTabControl
     Private Sub PrinezoTabCtrl_ControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles Me.ControlAdded
         ' ControlAdded runs after the page is already in Controls, so a count above one means a
         ' real page has joined the placeholder. The placeholder is then dropped and the context
-        ' menu saved while it was shown is restored.
+        ' menu saved while it was shown is restored. The new page is selected first: Mono's
+        ' Remove of the selected placeholder would leave the page after it selected but not shown.
         If Me.Controls.Count > 1 And TabCtrlContainsEmptyPage(Me) IsNot Nothing Then
             ContextMenuStrip = Me.m_CStripMenu
+            SelectedIndex = TabPages.Count - 1
             TabPages.Remove(TabCtrlContainsEmptyPage(Me))
         End If
         ' This assumes the new page is the last one. When the placeholder is re-added, it runs for

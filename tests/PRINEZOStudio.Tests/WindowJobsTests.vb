@@ -137,6 +137,7 @@ Public Class WindowJobsTests
         Studio.UI(Sub() DropTab(mf.TabCtrlModel2, data))
         Assert.Same(mf.TabCtrlModel2, Studio.UI(Function() data.Parent))
         Assert.False(Studio.UI(Function() mf.TabCtrlModel2.TabPages.Contains(mf.TabCtrlModel2.TabPageEmpty)))
+        Assert.True(Studio.UI(Function() mf.TabCtrlModel2.SelectedTab Is data And data.Visible))
         ' Horizontal takes over from vertical and keeps the panes, the lower one below a thin
         ' splitter; vertical again and horizontal again; pressed again, the tabs gather.
         ClickToolBar(f.ToolBarButtonSplitHor)
