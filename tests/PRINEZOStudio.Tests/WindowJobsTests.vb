@@ -264,6 +264,8 @@ Public Class WindowJobsTests
                       dlg.TxtBoxTabTitle.Text = Title
                       dlg.OK_Button.PerformClick()
                   End Sub)
+        ' The message box that may follow is answered only once the dialog is gone.
+        Studio.WaitFor(Function() Not dlg.Visible)
     End Sub
 
     Private Function AddDataTab(ByVal mf As ModelForm) As String
