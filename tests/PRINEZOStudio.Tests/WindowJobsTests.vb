@@ -200,8 +200,7 @@ Public Class WindowJobsTests
         AddDataTab(mf)
         AddDataTab(mf)
         Dim data1 As TabPage = Studio.UI(Function() mf.TabCtrlModel1.TabPages(1))
-        ChangeDescription(mf, "Data2")
-        Studio.Answer("OK")
+        ChangeDescription(mf, "Data2", "OK")
         Assert.Equal("Data1", Studio.UI(Function() data1.Text))
         Assert.Same(data1, Studio.UI(Function() m.colFileItems("Data1")))
         ChangeDescription(mf, "Prices")
@@ -256,16 +255,23 @@ Public Class WindowJobsTests
 
     ' Change Description on the first data tab: the dialog is modal, so it is started on the
     ' studio's thread and answered from here.
-    Private Sub ChangeDescription(ByVal mf As ModelForm, ByVal Title As String)
-        Studio.UIBegin(Sub() TabMenu(mf, 1, mf.TSMItemChangeTabTitle))
+    Private Sub ChangeDescription(ByVal mf As ModelForm, ByVal Title As String, Optional ByVal Answer As String = Nothing)
+        Dim done As Boolean = False
+        Studio.UIBegin(Sub()
+                           TabMenu(mf, 1, mf.TSMItemChangeTabTitle)
+                           done = True
+                       End Sub)
         Dim dlg As DlgChangeTabTitle = Studio.UI(Function() PRINEZOStudio.My.MyProject.Forms.DlgChangeTabTitle)
         Studio.WaitFor(Function() dlg.Visible)
         Studio.UI(Sub()
                       dlg.TxtBoxTabTitle.Text = Title
                       dlg.OK_Button.PerformClick()
                   End Sub)
-        ' The message box that may follow is answered only once the dialog is gone.
+        ' The message box that may follow is answered only once the dialog is gone, and the next
+        ' step waits for the menu item to return: Mono may run it inside the closed box's loop.
         Studio.WaitFor(Function() Not dlg.Visible)
+        If Answer IsNot Nothing Then Studio.Answer(Answer)
+        Studio.WaitFor(Function() done)
     End Sub
 
     Private Function AddDataTab(ByVal mf As ModelForm) As String
