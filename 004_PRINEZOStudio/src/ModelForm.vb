@@ -962,12 +962,15 @@ CFilItemFound:
 
         'Do not drop on same tab control
         If CurrDraggedTab.Owner IsNot sender Then
+            Dim FromMTCtrl As PrinezoTabControl = CurrDraggedTab.Owner
             'Drop it
             CurrMTCtrl.Controls.Add(CurrDraggedTab)
 
             'Remove from other tab control
             If CurrMTCtrl Is TabCtrlModel1 Then TabCtrlModel2.Controls.Remove(CurrDraggedTab)
             If CurrMTCtrl Is TabCtrlModel2 Then TabCtrlModel1.Controls.Remove(CurrDraggedTab)
+            ' Mono's Remove of the selected page selects the page after it without showing it.
+            If FromMTCtrl.SelectedTab IsNot Nothing Then FromMTCtrl.SelectedTab.Show()
             ' Keeps Owner in step with the new parent, which the check above relies on for the
             ' next drop.
             CurrDraggedTab.Owner = CurrMTCtrl

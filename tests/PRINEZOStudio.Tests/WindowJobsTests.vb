@@ -134,7 +134,10 @@ Public Class WindowJobsTests
         Assert.Same(Studio.UI(Function() mf.TabCtrlModel2.TabPageEmpty), Studio.UI(Function() mf.TabCtrlModel2.SelectedTab))
         ' The data tab dragged from the left pane into the right one.
         Dim data As CFileItem = Studio.UI(Function() CType(mf.TabCtrlModel1.TabPages(1), CFileItem))
+        Studio.UI(Sub() mf.TabCtrlModel1.SelectedTab = data)
         Studio.UI(Sub() DropTab(mf.TabCtrlModel2, data))
+        ' The left pane, which lost its selected tab, shows the tab it selects now.
+        Assert.True(Studio.UI(Function() mf.TabCtrlModel1.SelectedTab.Visible))
         Assert.Same(mf.TabCtrlModel2, Studio.UI(Function() data.Parent))
         Assert.False(Studio.UI(Function() mf.TabCtrlModel2.TabPages.Contains(mf.TabCtrlModel2.TabPageEmpty)))
         Assert.True(Studio.UI(Function() mf.TabCtrlModel2.SelectedTab Is data And data.Visible))
