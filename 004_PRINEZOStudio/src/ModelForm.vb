@@ -847,7 +847,10 @@ CFilItemFound:
             m_cModel.colFileItems.Remove(CurrFIt.Text)
 
             'Remove tab controls
-            ActivePrinezoTabCtrl.TabPages.Remove(CurrFIt)
+            Dim ActMTCtrl As PrinezoTabControl = ActivePrinezoTabCtrl()
+            ActMTCtrl.TabPages.Remove(CurrFIt)
+            ' Mono's Remove of the selected page selects the page after it without showing it.
+            If ActMTCtrl.SelectedTab IsNot Nothing Then ActMTCtrl.SelectedTab.Show()
 
         Else
             MsgBox("Cannot remove main model file!", MsgBoxStyle.Critical)
@@ -1108,6 +1111,8 @@ CFilItemFound:
                 ViewParamTestingTab = False
             Else
                 ActMTCtrl.TabPages.Remove(ActMTCtrl.SelectedTab)
+                ' Mono's Remove of the selected page selects the page after it without showing it.
+                If ActMTCtrl.SelectedTab IsNot Nothing Then ActMTCtrl.SelectedTab.Show()
             End If
         End If
 

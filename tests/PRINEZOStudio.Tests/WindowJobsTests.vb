@@ -174,10 +174,12 @@ Public Class WindowJobsTests
         Studio.UI(Sub() mf.TSMItemAddNewDataFile.PerformClick())
         Assert.Equal("Data1", Studio.UI(Function() mf.TabCtrlModel1.TabPages(1).Text))
         Assert.Equal("Data2", Studio.UI(Function() AddDataTab(mf)))
-        ' Exclude from Model drops the selected tab from the model.
+        ' Exclude from Model drops the selected tab from the model; the pane shows the tab it
+        ' selects next.
         TabMenu(mf, 1, mf.TSMItemRemoveFromModel)
         Assert.Equal(New String() {"Model", "Data2"}, Studio.UI(Function() TabTexts(mf)))
         Assert.False(Studio.UI(Function() m.colFileItems.Contains("Data1")))
+        Assert.True(Studio.UI(Function() mf.TabCtrlModel1.SelectedTab.Visible))
         ' Exclude and Delete also deletes the tab's file.
         Dim dat As String = Path.Combine(dir, "prices.dat")
         File.WriteAllText(dat, "data;" & vbLf)
@@ -185,9 +187,13 @@ Public Class WindowJobsTests
         TabMenu(mf, 2, mf.TSMIRemoveFromModelAndDeleteFile)
         Assert.False(File.Exists(dat))
         Assert.Equal(New String() {"Model", "Data2"}, Studio.UI(Function() TabTexts(mf)))
-        ' Close Tab closes the Parameter Test tab.
+        ' Close Tab closes the Parameter Report tab, and the pane shows the tab after it, then
+        ' the Parameter Test tab.
+        Studio.UI(Sub() mf.ViewParamReportTab = True)
         Studio.UI(Sub() f.MIParamTest.PerformClick())
         Assert.True(Studio.UI(Function() f.MIParamTest.Checked))
+        TabMenu(mf, 2, mf.TSMItemCloseTab)
+        Assert.True(Studio.UI(Function() mf.TabCtrlModel1.SelectedTab.Visible))
         TabMenu(mf, 2, mf.TSMItemCloseTab)
         Assert.Equal(New String() {"Model", "Data2"}, Studio.UI(Function() TabTexts(mf)))
         Assert.False(Studio.UI(Function() f.MIParamTest.Checked))
