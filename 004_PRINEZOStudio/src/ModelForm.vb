@@ -847,10 +847,7 @@ CFilItemFound:
             m_cModel.colFileItems.Remove(CurrFIt.Text)
 
             'Remove tab controls
-            Dim ActMTCtrl As PrinezoTabControl = ActivePrinezoTabCtrl()
-            ActMTCtrl.TabPages.Remove(CurrFIt)
-            ' Mono's Remove of the selected page selects the page after it without showing it.
-            If ActMTCtrl.SelectedTab IsNot Nothing Then ActMTCtrl.SelectedTab.Show()
+            ActivePrinezoTabCtrl.TabPages.Remove(CurrFIt)
 
         Else
             MsgBox("Cannot remove main model file!", MsgBoxStyle.Critical)
@@ -965,15 +962,12 @@ CFilItemFound:
 
         'Do not drop on same tab control
         If CurrDraggedTab.Owner IsNot sender Then
-            Dim FromMTCtrl As PrinezoTabControl = CurrDraggedTab.Owner
             'Drop it
             CurrMTCtrl.Controls.Add(CurrDraggedTab)
 
             'Remove from other tab control
             If CurrMTCtrl Is TabCtrlModel1 Then TabCtrlModel2.Controls.Remove(CurrDraggedTab)
             If CurrMTCtrl Is TabCtrlModel2 Then TabCtrlModel1.Controls.Remove(CurrDraggedTab)
-            ' Mono's Remove of the selected page selects the page after it without showing it.
-            If FromMTCtrl.SelectedTab IsNot Nothing Then FromMTCtrl.SelectedTab.Show()
             ' Keeps Owner in step with the new parent, which the check above relies on for the
             ' next drop.
             CurrDraggedTab.Owner = CurrMTCtrl
@@ -1111,8 +1105,6 @@ CFilItemFound:
                 ViewParamTestingTab = False
             Else
                 ActMTCtrl.TabPages.Remove(ActMTCtrl.SelectedTab)
-                ' Mono's Remove of the selected page selects the page after it without showing it.
-                If ActMTCtrl.SelectedTab IsNot Nothing Then ActMTCtrl.SelectedTab.Show()
             End If
         End If
 

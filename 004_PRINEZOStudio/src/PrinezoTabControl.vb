@@ -131,7 +131,10 @@ Public Class PrinezoTabControl
     Private Sub PrinezoTabCtrl_Invalidated(ByVal sender As Object, ByVal e As InvalidateEventArgs) Handles Me.Invalidated
         ' Mono's Remove leaves no page selected once ControlRemoved has added the placeholder; it
         ' then invalidates the control, and the placeholder is selected here so that it shows.
+        ' Its Remove of a selected page that another follows selects that page without showing it,
+        ' so the selected page is shown here too (Exclude from Model, Close Tab, a tab dragged out).
         If SelectedIndex = -1 And TabCount > 0 Then SelectedIndex = 0
+        If SelectedTab IsNot Nothing AndAlso Not SelectedTab.Visible Then SelectedTab.Show()
     End Sub
     Public Function TabCtrlContainsEmptyPage(ByVal TabCtrl As TabControl) As PrinezoTabPage
         For Each ATab As PrinezoTabPage In TabCtrl.TabPages
