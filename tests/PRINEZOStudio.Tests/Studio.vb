@@ -37,8 +37,11 @@ Friend Module Studio
         m_UIThread.SetApartmentState(ApartmentState.STA)
         m_UIThread.IsBackground = True
         m_UIThread.Start()
+        ' Mono raises the main window's Load inside its CreateHandle (from the WM_SHOWWINDOW of the new
+        ' window), before that records the UI thread: until then InvokeRequired is False and Invoke runs
+        ' a step on the calling thread, making the studio's windows there. So the wait is for InvokeRequired.
         Dim t As DateTime = Now.AddSeconds(60)
-        Do Until PRINEZOStudio.Helper.fMainForm IsNot Nothing AndAlso PRINEZOStudio.Helper.fMainForm.IsHandleCreated
+        Do Until PRINEZOStudio.Helper.fMainForm IsNot Nothing AndAlso PRINEZOStudio.Helper.fMainForm.InvokeRequired
             If Now > t Then Throw New TimeoutException("The studio did not start.")
             Thread.Sleep(100)
         Loop
