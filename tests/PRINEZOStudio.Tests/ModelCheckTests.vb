@@ -244,13 +244,14 @@ Public Class ModelCheckTests
     Public Sub TheStartAndOptionsReadTheEnginesVersionAndMPL()
         ' MPL entries are shown because the engine offers MPL.
         Assert.True(Studio.UI(Function() IsMPLRegistered And Studio.Main.MICNewModelMPL.Visible And Studio.Main.MICOpenMPL.Visible))
-        Dim opt As New OptionsForm
+        ' The dialog is made and disposed on the studio's thread: libgdiplus and Pango may not measure text on two threads at once.
         Dim sVersion As String = Studio.UI(Function()
-                                               opt.m_fMainForm = Studio.Main
-                                               opt.LoadSettings()
-                                               Return opt.LMOPSDLLVersion.Text
+                                               Using opt As New OptionsForm
+                                                   opt.m_fMainForm = Studio.Main
+                                                   opt.LoadSettings()
+                                                   Return opt.LMOPSDLLVersion.Text
+                                               End Using
                                            End Function)
-        opt.Dispose()
         ' The studio reads the version as "d.dd" after a six-character prefix; 9.00 is newer than the abortable minimum.
         Assert.Matches("^.{6}\d\.\d\d", sVersion)
         Assert.True(IsNewerVersion(sPRINEZODllAbortableMinVer, sVersion.Substring(6, 4)) And Studio.Main.IsAbortable)
