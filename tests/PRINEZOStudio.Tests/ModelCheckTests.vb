@@ -244,7 +244,7 @@ Public Class ModelCheckTests
     Public Sub TheStartAndOptionsReadTheEnginesVersionAndMPL()
         ' MPL entries are shown because the engine offers MPL.
         Assert.True(Studio.UI(Function() IsMPLRegistered And Studio.Main.MICNewModelMPL.Visible And Studio.Main.MICOpenMPL.Visible))
-        ' The dialog is made and disposed on the studio's thread: libgdiplus and Pango may not measure text on two threads at once.
+        ' The dialog is made and disposed on the studio's thread, where the studio makes its dialogs; WinForms controls are not for two threads.
         Dim sVersion As String = Studio.UI(Function()
                                                Using opt As New OptionsForm
                                                    opt.m_fMainForm = Studio.Main
