@@ -455,7 +455,7 @@ Public Class CFileItem
             ' The next call is needed since otherwise the scroll thumb of the 
             ' syntaxedit component is still visible at the moved to point.
             ' ================================================================== 
-            System.Windows.Forms.Application.DoEvents()
+            If Not Helper.fMainForm.InvokeRequired Then System.Windows.Forms.Application.DoEvents()
         Catch exc As Exception
             MsgBox("Error while saving file '" & Me.sFileName & "'" & ControlChars.CrLf _
                     & "System message: " & exc.Message, MsgBoxStyle.Critical)

@@ -92,7 +92,9 @@ Public Class CModel
             fiTmp.bIsDirty = Not DoEnable
         Next
         ModelIsDirty = False
-        Application.DoEvents()
+        ' The worker and the engine's thread call this too. .NET's DoEvents pumps only the caller's own
+        ' messages; Mono's reads the UI thread's X events there, racing the UI thread over its windows.
+        If Not fMainForm.InvokeRequired Then Application.DoEvents()
     End Sub
 
     ''' <summary>
