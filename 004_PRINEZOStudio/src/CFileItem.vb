@@ -64,7 +64,7 @@ Public Class CFileItem
             Return PrinezoSyntaxEdit.Visible AndAlso (PrinezoSyntaxEdit.Gutter.Options And GutterOptions.gShowLineNumbers) <> 0
         End Get
         Set(ByVal Value As Boolean)
-            PrinezoSyntaxEdit.Gutter.Options = GutterOptions.gShowLineNumbers And -Value
+            PrinezoSyntaxEdit.Gutter.Options = (PrinezoSyntaxEdit.Gutter.Options And Not GutterOptions.gShowLineNumbers) Or (GutterOptions.gShowLineNumbers And -Value)
             Helper.fMainForm.MIViewShowLineNumbers.Checked = Value
         End Set
     End Property
@@ -105,14 +105,14 @@ Public Class CFileItem
             If eFT = eFileTypes.eiMPS Or eFT = eFileTypes.eiTriplet Or eFT = eFileTypes.eiLindo _
                 Or eFT = eFileTypes.eiAMPLMod Or eFT = eFileTypes.eiMPL Or eFT = eFileTypes.eiDat Then
                 Me.PrinezoSyntaxEdit.Font = fontPrinezoSyntaxEdit
+                ' Only the font the editor no longer uses is disposed.
+                fontOutput.Dispose()
                 Me.PrinezoSyntaxEdit.AllowDrop = True
             Else
                 Me.PrinezoSyntaxEdit.Gutter.Visible = False
+                fontPrinezoSyntaxEdit.Dispose()
             End If
             Me.InitPrinezoEditorLang(eFT)
-
-            fontOutput.Dispose()
-            fontPrinezoSyntaxEdit.Dispose()
         Else
             Dim fontOutput As New Font("Courier New", 9.0!, FontStyle.Italic)
 
@@ -135,14 +135,15 @@ Public Class CFileItem
 
     ''' <summary>
     ''' This handles both DragEnter and DragOver. Only a drag of exactly one file name is
-    ''' considered. If Copy is not allowed, Effect is left unchanged.
+    ''' considered; a drag without file names (a text) is refused. If Copy is not allowed, Effect
+    ''' is left unchanged.
     ''' </summary>
     Public Sub PrinezoSyntaxEdit_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PrinezoSyntaxEdit.DragEnter, PrinezoSyntaxEdit.DragOver
         Dim sDraggedFileName As String = ""
 
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
-            If e.Data.GetData(DataFormats.FileDrop).Length = 1 _
-                And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String") Then
+            If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso (e.Data.GetData(DataFormats.FileDrop).Length = 1 _
+                And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String")) Then
                 sDraggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
 
@@ -400,6 +401,8 @@ Public Class CFileItem
             Helper.OutputWriteLn("Error while loading file '" & sFileToLoad & "'." & ControlChars.CrLf & "System message: " & ex.Message)
             Return False
         End Try
+        ' The file loaded, which may be one chosen in the dialog, is the item's file from now on.
+        Me.sFileName = sFileToLoad
 
         If Not Me.fModelForm.m_cModel.m_sFileNameModel Is Nothing Then
             ' Directories are compared case-insensitively. Watching resumes only for model files
@@ -603,7 +606,6 @@ Public Class CFileItem
             Dim oStrReader As StreamReader
             Dim i As Integer = 0
 
-            oStrReader = New StreamReader(sFileName, False)
             oStrReader = File.OpenText(sFileName)
 
             ' The lexer is cleared so the banner and the partial text are not coloured.
@@ -618,11 +620,13 @@ Public Class CFileItem
             Me.PrinezoSyntaxEdit.Lines.Add("")
             ' The seven header lines count towards the total, so iLinesToShow lines of the file
             ' follow them.
-            While Me.PrinezoSyntaxEdit.Lines.Count < Helper.iLinesToShow + 7
-                Me.PrinezoSyntaxEdit.Lines.Add(oStrReader.ReadLine())
-            End While
-
-            oStrReader.Close()
+            Try
+                While Me.PrinezoSyntaxEdit.Lines.Count < Helper.iLinesToShow + 7
+                    Me.PrinezoSyntaxEdit.Lines.Add(oStrReader.ReadLine())
+                End While
+            Finally
+                oStrReader.Close()
+            End Try
             oStrReader = Nothing
             Me.bFileLoadedCompletely = False
             Me.PrinezoSyntaxEdit.MoveToLine(0)

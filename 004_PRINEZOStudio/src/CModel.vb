@@ -785,13 +785,15 @@ Public Class CModel
             Exit Sub
         End Try
         OutputWriteLn("Execution of AMPL model finished.")
+        Dim swTmp As StreamWriter = Nothing
         Try
-            Dim swTmp As StreamWriter = File.CreateText(GetFileNameFromTabPage(eFileTypes.eiMSS))
+            swTmp = File.CreateText(GetFileNameFromTabPage(eFileTypes.eiMSS))
             EnablePrinezoSyntaxEditEvents(False)
             swTmp.Write(PrinezoModelInstance.AMPLOutputBuffer)
             swTmp.Close()
             swTmp.Dispose()
         Catch exc As Exception
+            If Not swTmp Is Nothing Then swTmp.Close()
             OutputWriteLn("Error while writing AMPL output to solution summary file! ")
             CurrOp = CurrentOp.OpNone
             DoExceptionJobs()
@@ -1252,6 +1254,7 @@ Public Class CModel
             xWSettings = Nothing
         Catch exc As Exception
             MsgBox("I/O error while saving main model file." & vbCrLf & "System message: " & exc.Message, MsgBoxStyle.Critical)
+            If Not xWriter Is Nothing Then xWriter.Close()
             Return False
         End Try
         OutputWriteLn("Saved " & m_sFileNameModel)
@@ -1452,12 +1455,19 @@ Public Class CModel
         Dim srDAT_single As StreamReader
         ' Contents are joined in array order with nothing in between. A file without a final line
         ' break therefore runs straight into the next file's first line.
-        For Each sDAT_single In DATFileArray
-            srDAT_single = New StreamReader(sDAT_single)
-            sDATGesamt.Append(srDAT_single.ReadToEnd)
-            srDAT_single.Close()
-            srDAT_single = Nothing
-        Next
+        Try
+            For Each sDAT_single In DATFileArray
+                srDAT_single = New StreamReader(sDAT_single)
+                sDATGesamt.Append(srDAT_single.ReadToEnd)
+                srDAT_single.Close()
+                srDAT_single = Nothing
+            Next
+        Catch
+            ' A data file that cannot be read leaves no temp file behind.
+            swDAT_Temp.Close()
+            File.Delete(sDAT_TempFileName)
+            Throw
+        End Try
         swDAT_Temp.Write(sDATGesamt.ToString)
         swDAT_Temp.Close()
         swDAT_Temp = Nothing
@@ -1520,9 +1530,9 @@ Public Class CModel
             sFormatString = "{0,-30} {1:0.0#########}"
             swSSum.WriteLine(sFormatString, "Solverstatus:", BckGrndPrinezoModel.SolverStatus.ToString)
             swSSum.WriteLine(sFormatString, "Solutionstatus:", BckGrndPrinezoModel.SolutionStatus.ToString)
-            swSSum.WriteLine(sFormatString, "LP objective function value:", BckGrndPrinezoModel.LPObjFunctValue.ToString)
+            swSSum.WriteLine(sFormatString, "LP objective function value:", BckGrndPrinezoModel.LPObjFunctValue)
             If CBool(BckGrndPrinezoModel.IsIPModel) Then
-                swSSum.WriteLine(sFormatString, "IP objective function value:", BckGrndPrinezoModel.IPObjFunctValue.ToString)
+                swSSum.WriteLine(sFormatString, "IP objective function value:", BckGrndPrinezoModel.IPObjFunctValue)
             End If
             ' For infeasible, unbounded or no solution, only the title and status lines are
             ' written.
@@ -1555,7 +1565,7 @@ Public Class CModel
                 dLPSolution = BckGrndPrinezoModel.get_ColLPSol(iColIdx)
                 dIPSolution = BckGrndPrinezoModel.get_ColIPSol(iColIdx)
 
-                swSSum.WriteLine(sFormatString, iColIdx.ToString, sTmp, dLPSolution.ToString, dIPSolution.ToString)
+                swSSum.WriteLine(sFormatString, iColIdx.ToString, sTmp, dLPSolution, dIPSolution)
             Next iColIdx
 
             swSSum.Close()
@@ -1593,9 +1603,9 @@ Public Class CModel
             Dim tmpPrinezoProfile As CPrinezoProfile
             If File.Exists(m_sFileNamePRO) Then
                 tmpPrinezoProfile = New CPrinezoProfile(Path.GetDirectoryName(m_sFileNamePRO), Path.GetFileNameWithoutExtension(m_sFileNamePRO), True, 0)
-                ' Collection.Add throws ArgumentException for a key that is already present, and
-                ' that ends up in the Catch below.
-                colPRINEZOProfiles.Add(tmpPrinezoProfile, tmpPrinezoProfile.NameOfProfile)
+                ' A default profile registered by an earlier call stays; the project .pro is loaded
+                ' again all the same.
+                If Not colPRINEZOProfiles.Contains(tmpPrinezoProfile.NameOfProfile) Then colPRINEZOProfiles.Add(tmpPrinezoProfile, tmpPrinezoProfile.NameOfProfile)
                 tmpPrinezoProfile = Nothing
                 axPRINEZO.ReadProfile(m_sFileNamePRO)
             End If

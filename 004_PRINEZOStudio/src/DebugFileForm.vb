@@ -46,8 +46,8 @@ Public Class DebugFileForm
         End Get
         Set(ByVal Value As Boolean)
             ' Boolean True converts to -1, so the And keeps the ShowLineNumbers flag, and False
-            ' gives 0. Either way every other gutter option is overwritten.
-            PrinezoSyntaxEditDEBUG.Gutter.Options = PRINEZOEditor.Editor.GutterOptions.ShowLineNumbers And Value
+            ' gives 0. The other gutter options stay as they are.
+            PrinezoSyntaxEditDEBUG.Gutter.Options = (PrinezoSyntaxEditDEBUG.Gutter.Options And Not PRINEZOEditor.Editor.GutterOptions.ShowLineNumbers) Or (PRINEZOEditor.Editor.GutterOptions.ShowLineNumbers And Value)
             fMainForm.MIViewShowLineNumbers.Checked = Value
         End Set
     End Property
@@ -56,7 +56,7 @@ Public Class DebugFileForm
     'Purpose: init new form. Called from MinForm when creating a new window.
     '---
     Public Sub New(ByVal f_fMainForm As MainForm, ByVal s_DebugFileName As String, ByVal s_ModelProFile As String)
-
+        InitializeComponent()
         InitDebugFileForm(f_fMainForm, s_DebugFileName, s_ModelProFile)
     End Sub
 
@@ -119,7 +119,7 @@ Public Class DebugFileForm
         PrinezoSyntaxEditDEBUG.TabStop = False
         Dim f As New Font("Courier New", 10)
         PrinezoSyntaxEditDEBUG.Font = f
-        f.Dispose()
+        AddHandler PrinezoSyntaxEditDEBUG.Disposed, Sub() f.Dispose()
         SetLeftMarginColor()
 
         PrinezoSyntaxEditDEBUG.AllowDrop = True
@@ -148,9 +148,9 @@ Public Class DebugFileForm
         Dim draggedFileName As String = ""
         ' If the source does not allow Copy, e.Effect is left as it is.
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
-            ' Only a drag of exactly one string file name is considered. With several files,
-            ' draggedFileName stays empty.
-            If ((e.Data.GetData(DataFormats.FileDrop).Length = 1) And _
+            ' Only a drag of exactly one string file name is considered. With several files, or
+            ' none (a dragged text), draggedFileName stays empty.
+            If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso ((e.Data.GetData(DataFormats.FileDrop).Length = 1) And _
                 (e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String"))) Then
                 draggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
@@ -209,11 +209,13 @@ Public Class DebugFileForm
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     If .FileName Is Nothing Then
                         MsgBox("File name is empty - file will not be saved.", MsgBoxStyle.Critical)
+                        .Dispose()
                         Return False
                     End If
                     strFileName = .FileName
                     .Dispose()
                 Else
+                    .Dispose()
                     Return False
                 End If
             End With
@@ -226,6 +228,10 @@ Public Class DebugFileForm
             Return False
         End Try
 
+        ' The file saved to is the window's file from now on, and its tab shows it.
+        DebugFileName = strFileName
+        ShowTabText = "Debug " & DebugFileName
+        Text = DebugFileName
         Return True
     End Function
 

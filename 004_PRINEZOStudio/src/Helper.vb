@@ -335,10 +335,13 @@ Friend Module Helper
             arrOld = Split(sOld, ".")
             arrNew = Split(sNew, ".")
 
-            For i As Integer = 0 To Math.Min(arrOld.Length, arrNew.Length) - 1
-                If Val(arrOld(i)) < Val(arrNew(i)) Then
+            ' A component that one version lacks counts as 0, so 1.9.1 is newer than 1.9.
+            For i As Integer = 0 To Math.Max(arrOld.Length, arrNew.Length) - 1
+                Dim dOld As Double = If(i < arrOld.Length, Val(arrOld(i)), 0)
+                Dim dNew As Double = If(i < arrNew.Length, Val(arrNew(i)), 0)
+                If dOld < dNew Then
                     Return True
-                ElseIf Val(arrOld(i)) > Val(arrNew(i)) Then
+                ElseIf dOld > dNew Then
                     Return False
                 End If
             Next i

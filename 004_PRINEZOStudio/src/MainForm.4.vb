@@ -253,7 +253,7 @@ Partial Public Class MainForm
             guid = New Guid(CStr(mi.Tag))
             dc = sdManager.FindControl(guid)
             If Not dc Is Nothing Then dc.Open(TD.SandDock.WindowOpenMethod.OnScreenActivate)
-            MIViewShowOutputWindow.Checked = Not dc.Collapsed
+            If Not dc Is Nothing Then MIViewShowOutputWindow.Checked = Not dc.Collapsed
         End If
     End Sub
 
@@ -321,8 +321,8 @@ Partial Public Class MainForm
 
     Friend Sub SplitActiveModelHoriz(ByVal SplitModelForm As ModelForm)
         SplitModelForm.SplitHoriz_Click()
-        ToolBarButtonSplitVert.Pushed = SplitModelForm.m_bVSplitOn And SplitModelForm.Focused
-        ToolBarButtonSplitHor.Pushed = SplitModelForm.m_bHSplitOn And SplitModelForm.Focused
+        ToolBarButtonSplitVert.Pushed = SplitModelForm.m_bVSplitOn And SplitModelForm.ContainsFocus
+        ToolBarButtonSplitHor.Pushed = SplitModelForm.m_bHSplitOn And SplitModelForm.ContainsFocus
     End Sub
 
     Friend Sub SplitActiveModelHoriz_Click()

@@ -134,9 +134,9 @@ Partial Public Class MainForm
                 Helper.OutputWriteLn("Model conversion done.")
                 NewModel(eiFT, sModelName, True)
                 Helper.OutputWriteLn("Converted model sucessfully read.")
-                ' The temp file is deleted only when it was loaded completely; otherwise it stays
-                ' on disk.
-                If .ActiveFileItem.bFileLoadedCompletely Then System.IO.File.Delete(sModelName)
+                ' The temp file is deleted only when the new model loaded it completely; otherwise
+                ' it stays on disk.
+                If ActiveModel().GetModelFItem.bFileLoadedCompletely Then System.IO.File.Delete(sModelName)
             Catch e As Exception
                 sErr = "Error while converting model." & vbCrLf & _
                        "System message: " & e.Message
@@ -461,11 +461,12 @@ Partial Public Class MainForm
 
     Private Function GetDDFilename(ByRef sFileName As String, ByVal e As System.Windows.Forms.DragEventArgs) As Boolean
 
-        ' Only a copy drop of exactly one file name with a valid extension is accepted.
+        ' Only a copy drop of exactly one file name with a valid extension is accepted; a drag
+        ' without file names (a text) has no FileDrop data.
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
             Dim sNames As Array
             sNames = e.Data.GetData(DataFormats.FileDrop)
-            If sNames.Length = 1 And sNames.GetValue(0).GetType Is GetType(String) Then
+            If sNames IsNot Nothing AndAlso (sNames.Length = 1 And sNames.GetValue(0).GetType Is GetType(String)) Then
                 sFileName = sNames(0)
                 Return IsFileExtensionValid(sFileName)
             End If
@@ -568,7 +569,7 @@ Partial Public Class MainForm
         Dim dcDockControls() As Object
         Dim i As Integer
         If InvokeRequired Then
-            Me.Invoke(New ProjectHOpened(AddressOf ProjectOpened), New Object() {CheckIfModelOpened})
+            Return CBool(Me.Invoke(New ProjectHOpened(AddressOf ProjectOpened), New Object() {CheckIfModelOpened}))
         Else
             dcDockControls = sdManager.GetDockControls
             For i = 0 To dcDockControls.Length - 1

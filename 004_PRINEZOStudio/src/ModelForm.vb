@@ -774,7 +774,7 @@ CFilItemFound:
                     If CType(ActivePrinezoTabCtrl.SelectedTab, CFileItem).eiFileType = eFileTypes.eiDat Then
                         ' The .dat references in the MPL model are built from the form text and
                         ' the old and new titles.
-                        m_cModel.SetDatNameInMPL(m_cModel.GetModelFItem, Me.Text & "." & sOldTitle & ".dat", Me.Text & "." & DlgChangeTabTitle.TxtBoxTabTitle.Text & ".dat")
+                        m_cModel.SetDatNameInMPL(m_cModel.GetModelFItem, Me.Text & "." & sOldTitle & ".dat", Me.Text & "." & sNewTitle & ".dat")
                     End If
                 End If
 
@@ -928,9 +928,9 @@ CFilItemFound:
 
     Private Sub TabCtrlModel_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TabCtrlModel1.DragOver, TabCtrlModel2.DragOver
 
-        Dim CurrDraggedTab As New PrinezoTabPage
+        Dim CurrDraggedTab As PrinezoTabPage = Nothing
 
-        'It will be either of these two types of tabs being dragged
+        'Only these two types of tabs move between the panes; another dragged tab stays Nothing
         If e.Data.GetDataPresent(GetType(CFileItem)) Then CurrDraggedTab = CType(e.Data.GetData(GetType(CFileItem)), CFileItem)
         If e.Data.GetDataPresent(GetType(ProgressValuesTabPage)) Then CurrDraggedTab = CType(e.Data.GetData(GetType(ProgressValuesTabPage)), ProgressValuesTabPage)
 

@@ -52,8 +52,8 @@ Partial Public Class OptionsForm
         m_fMainForm.m_sLocationOfMOPSAMPLEXE = TBLocationOfMOPSAMPLEXE.Text
         m_fMainForm.m_sLocationOfMathProgDLL = TBLocationOfMathProgDLL.Text
 
-        ' TBAMPLBufferMaxSize_Validating has already required a number of at least 1024. CInt
-        ' rounds any fraction to even, so "2048.5" is stored as 2048.
+        ' TBAMPLBufferMaxSize_Validating has already required a number from 1024 to the Integer
+        ' maximum. CInt rounds any fraction to even, so "2048.5" is stored as 2048.
         m_fMainForm.m_iAMPLBufferMaxSize = CInt(TBAMPLBufferMaxSize.Text)
         ' The working directory is saved through ClearSlashesFromPath, so LoadSettings later shows
         ' the processed path, not the text as typed.
@@ -182,7 +182,7 @@ Partial Public Class OptionsForm
     Private Sub TBAMPLBufferMaxSize_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TBAMPLBufferMaxSize.Validating
         ' IsNumeric accepts decimal text, so the limit is checked as a Double, and "1023.9" is
         ' rejected.
-        If Not IsNumeric(TBAMPLBufferMaxSize.Text) OrElse CDbl(TBAMPLBufferMaxSize.Text) < 1024 Then
+        If Not IsNumeric(TBAMPLBufferMaxSize.Text) OrElse CDbl(TBAMPLBufferMaxSize.Text) < 1024 OrElse CDbl(TBAMPLBufferMaxSize.Text) > Integer.MaxValue Then
             MsgBox("AMPL output buffer size must be at least 1024 bytes.", MsgBoxStyle.Exclamation)
             ' The last saved value is restored, and e.Cancel is left unset, so focus still leaves
             ' the box.

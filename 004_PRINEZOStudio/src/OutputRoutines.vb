@@ -42,8 +42,9 @@ Public Class OutputRoutines
 
     Public Sub PrinezoSyntaxEditOutput_DragOver(ByVal sender As Object, _
        ByVal e As DragEventArgs)
-        Dim strFilename As String
-        strFilename = CStr(e.Data.GetData("FileNameW"))
+        Dim strFilename As String = ""
+        ' The file names come as a string array, and a dragged text has none.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then strFilename = e.Data.GetData(DataFormats.FileDrop)(0)
         If (IsFileExtensionValid(strFilename)) Then
             e.Effect = DragDropEffects.Copy
         Else
@@ -53,8 +54,8 @@ Public Class OutputRoutines
 
     Public Sub PrinezoSyntaxEditOutput_DragDrop(ByVal sender As Object, _
        ByVal e As DragEventArgs)
-        Dim strFilename As String
-        strFilename = CStr(e.Data.GetData("FileNameW"))
+        Dim strFilename As String = ""
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then strFilename = e.Data.GetData(DataFormats.FileDrop)(0)
         If IsFileExtensionValid(strFilename) Then
             fMainForm.OpenFileOrNewModel(strFilename)
         End If

@@ -220,7 +220,13 @@ Public Class PrinezoProfileDGVEditor
       End If
       i += 1
     End While
-    If ColIsEmpty Then Me.Columns.RemoveAt(ColumnIndex)
+    If ColIsEmpty Then
+      ' The column's controls go with it, and the controls right of it move one column left
+      ' with their cells.
+      ClearPrinezoCtrlsInCol(ColumnIndex)
+      Me.Columns.RemoveAt(ColumnIndex)
+      If ColumnIndex < Me.ColumnCount Then RefreshPRINEZOCtrlCollectionByCol(ColumnIndex)
+    End If
   End Sub
 
   Private Function MustSetDefaultValueInCell( _
@@ -539,11 +545,9 @@ Public Class PrinezoProfileDGVEditor
         ReDim Preserve ResMatrix(Me.ColumnCount - 1, ProfileIndex)
         ResMatrix(0, ProfileIndex) = ParamValue
         For ColIndex = 1 To Me.ColumnCount - 1
-          If Me.Item(ColIndex, RowIndex).Tag Is Nothing Then Me.Item(ColIndex, RowIndex).Tag = "NA"
-          ' The "NA" is written back into the cell Tag, so after generation the checks that
-          ' compare Tag with "" treat these cells as filled.
-          If Me.Item(ColIndex, RowIndex).Tag = "" Then Me.Item(ColIndex, RowIndex).Tag = "NA"
-          ResMatrix(ColIndex, ProfileIndex) = Me.Item(ColIndex, RowIndex).Tag.ToString
+          ' An empty cell gives "NA" in the matrix only; its Tag stays empty for the grid's checks.
+          ResMatrix(ColIndex, ProfileIndex) = CStr(Me.Item(ColIndex, RowIndex).Tag)
+          If ResMatrix(ColIndex, ProfileIndex) = "" Then ResMatrix(ColIndex, ProfileIndex) = "NA"
         Next
         ProfileIndex += 1
       End If

@@ -23,6 +23,13 @@ Public Class PrinezoTabControl
 
             TabPage.Font = PrinezoTabControl.Font
             TabPage.Top = 0
+            ' The form is shown inside the page, filling it, and names the tab.
+            TabPage.Text = Form.Text
+            Form.TopLevel = False
+            Form.FormBorderStyle = FormBorderStyle.None
+            Form.Dock = DockStyle.Fill
+            TabPage.Controls.Add(Form)
+            Form.Show()
 
             MyBase.Add(CType(TabPage, PrinezoTabPage))
             PrinezoTabControl.ResumeLayout()
@@ -46,7 +53,7 @@ Public Class PrinezoTabControl
 
     Public ReadOnly Property PrinezoTabPages(ByVal TheTabCtrl As TabControl) As PrinezoTabPageCollection
         Get
-            Return TabPages
+            Return Items
         End Get
     End Property
     Public Property Owner() As ModelForm

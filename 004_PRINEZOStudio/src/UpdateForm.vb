@@ -59,12 +59,12 @@ Public Class UpdateForm
                 LabelNewStudioVer.Text = "PRINEZO Studio v" & Helper.sNewStudioVer
                 LabelNewDLLVer.Text = "PRINEZO.DLL v" & Helper.sNewDllVer
                 LabelClick.Text = "Click 'OK' to proceed to the following download-page:"
-                ' Wraps a link longer than 68 characters; this changes Helper.sDownloadLink
-                ' itself, not just the label.
-                If Helper.sDownloadLink.Length > 68 Then
-                    Helper.sDownloadLink = Helper.sDownloadLink.Insert(68, vbCrLf)
-                End If
+                ' Wraps a link longer than 68 characters on the label only; the click opens it
+                ' without the line break.
                 LinkLabelPRINEZO.Text = Helper.sDownloadLink
+                If Helper.sDownloadLink.Length > 68 Then
+                    LinkLabelPRINEZO.Text = Helper.sDownloadLink.Insert(68, vbCrLf)
+                End If
                 ButtonOK.Enabled = True
                 ButtonOK.Focus()
                 ' If DoLoadJobs ran on a hidden form, the form appears only when an update exists.
@@ -89,8 +89,8 @@ Public Class UpdateForm
     End Sub
 
     Private Sub LinkLabelPRINEZO_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelPRINEZO.LinkClicked
-        ' The label holds the address without a scheme.
-        Help.ShowHelp(Me, "http://" & LinkLabelPRINEZO.Text)
+        ' The label holds the address without a scheme, a long one wrapped.
+        Help.ShowHelp(Me, "http://" & LinkLabelPRINEZO.Text.Replace(vbCrLf, ""))
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click

@@ -84,6 +84,13 @@ Public Class FileJobsTests
             Assert.Equal(DragDropEffects.Copy, drag.Effect)
             Studio.UI(Sub() Studio.Raise(m.PanelMain, "OnDragDrop", drag))
             Studio.WaitFor(opened)
+
+            ' A dragged text, which holds no file names, is refused by the panel and the editor.
+            Dim text As New DragEventArgs(New DataObject(DataFormats.Text, "ROWS"), 0, 10, 10, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
+            Studio.UI(Sub() Studio.Raise(m.PanelMain, "OnDragEnter", text))
+            Assert.Equal(DragDropEffects.None, text.Effect)
+            Studio.UI(Sub() Studio.Raise(Edit(Helper.ActiveModel.GetModelFItem), "OnDragOver", text))
+            Assert.Equal(DragDropEffects.None, text.Effect)
         Finally
             Studio.CloseAll()
         End Try
@@ -226,6 +233,17 @@ Public Class FileJobsTests
             Studio.WaitFor(Function() Studio.Output().Contains("Saving: " & Path.Combine(dir, "h.mps")))
             Assert.Equal("NAME g", File.ReadAllText(Path.Combine(dir, "h.mps")))
             Assert.Equal(Path.Combine(dir, "h.mps"), Studio.UI(Function() Helper.ActiveModel.GetModelFItem.sFileName))
+
+            ' A debug window saved under another name is that file from then on.
+            Studio.UI(Sub() m.OpenFileOrNewModel(Write(dir, "a.debug.txt", "dump")))
+            Studio.UIBegin(Sub() m.MISaveFileAs.PerformClick())
+            Studio.Answer("Save", Path.Combine(dir, "b.debug.txt"))
+            Studio.UI(Sub()
+                          Helper.ActiveDebugFile().PrinezoSyntaxEditDEBUG.Text = "dump 2"
+                          m.MISaveFile.PerformClick()
+                      End Sub)
+            Assert.Equal({"dump", "dump 2"}, {"a", "b"}.Select(Function(n) File.ReadAllText(Path.Combine(dir, n & ".debug.txt"))))
+            Assert.Equal("Debug " & Path.Combine(dir, "b.debug.txt"), Studio.UI(Function() Helper.ActiveDebugFile().TabText))
         Finally
             Studio.CloseAll()
         End Try

@@ -143,6 +143,11 @@ Public Class ModelCheckTests
     <Fact>
     Public Sub ConvertModelOpensTheConvertedTextWithTheSameDimensions()
         Dim src As CModel = OpenModel(MakeFile("c.mps", SmallMps))
+        ' The source model shows its Parameter Test tab, which is no file.
+        Studio.UI(Sub()
+                      src.ModelForm.ViewParamTestingTab = True
+                      src.ModelForm.TabCtrlModel1.SelectedTab = src.ModelForm.m_fPrinezoTestParamsTabPage
+                  End Sub)
         For Each target As String In {"MPS", "Triplet", "Lindo"}
             Studio.UI(Sub()
                           src.ModelForm.Activate()
@@ -154,6 +159,9 @@ Public Class ModelCheckTests
                           End Select
                       End Sub)
             Assert.Contains("Converted model sucessfully read.", Studio.Output())
+            Assert.DoesNotContain("Error while converting model.", Studio.Output())
+            ' The converted text, read completely, is gone from the temp folder.
+            Assert.False(File.Exists(Path.Combine(Path.GetTempPath, "c")))
             Dim conv As CModel = Studio.UI(Function() ActiveModel())
             Assert.NotSame(src, conv)
             Assert.Equal(target, Studio.UI(Function() conv.GetModelFItem.TabPageType.ToString.Substring(2)))

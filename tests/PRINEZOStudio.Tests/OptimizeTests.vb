@@ -144,7 +144,7 @@ end;
             Assert.Contains("Solution status: IPOptimalSolution" & vbLf & "Optimal IP solution found!", sOut.Replace(vbCr, ""))
             Dim mss As String = File.ReadAllText(Path.ChangeExtension(model.m_sFileNameModel, ".mss"))
             Assert.Contains("IP objective function value:   -19", mss)
-            Assert.Contains("1       X1            2.83333333333333                    3", mss)
+            Assert.Contains("1       X1                   2.8333333                  3.0", mss)
             ' Summary, statistics and both solutions are written and shown in their tabs.
             For Each t As eFileTypes In {eFileTypes.eiMSS, eFileTypes.eiSTA, eFileTypes.eiLPS, eFileTypes.eiIPS}
                 Assert.Contains("IPOptimalSolution", Tab(model, t))

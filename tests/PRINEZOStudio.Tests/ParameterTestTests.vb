@@ -119,6 +119,30 @@ Public Class ParameterTestTests
     End Sub
 
     <Fact>
+    Public Sub AValueColumnLeftEmptyGoesAndTheValuesRightOfItMoveLeft()
+        Dim m As CModel = OpenModel()
+        Try
+            Studio.UI(Sub()
+                          Dim g As PrinezoProfileDGVEditor = Grid(m)
+                          ' An edit box parameter with a second value, typed in the third value column.
+                          Choose(g, 0, "xmiter")
+                          g.TSMIAddValCol.PerformClick()
+                          g.TSMIAddValCol.PerformClick()
+                          Studio.Raise(g, "OnCellDoubleClick", New DataGridViewCellEventArgs(3, 0))
+                          Ctrl(g, 3, 0).ParamWinControl.Text = "50"
+                          ' Choosing another parameter drops the empty second column.
+                          Choose(g, 1, "xmxnod")
+                          Assert.Equal(3, g.ColumnCount)
+                          Assert.Equal({"0", "50"}, {1, 2}.Select(Function(c) CStr(g.Item(c, 0).Tag)))
+                          Assert.Equal(2, Ctrl(g, 2, 0).ColumnIndex)
+                          Assert.Equal("50", Ctrl(g, 2, 0).ParamWinControl.Text)
+                      End Sub)
+        Finally
+            Studio.CloseModel(m)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheGridMenuActsOnTheValueControlRightClicked()
         Dim m As CModel = OpenModel()
         Try

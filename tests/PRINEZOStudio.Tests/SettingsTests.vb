@@ -141,12 +141,13 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    ''' <summary>Runs the update check of UpdateForm (as at start-up) and returns its message.</summary>
-    Private Function CheckForUpdates() As String
+    ''' <summary>Runs the update check of UpdateForm (as at start-up) and returns its message; OK is clicked if asked.</summary>
+    Private Function CheckForUpdates(Optional ByVal ClickOK As Boolean = False) As String
         Dim f As UpdateForm = Studio.UI(Function() New UpdateForm)
         Studio.UI(Sub() f.DoLoadJobs())
         Studio.WaitFor(Function() f.ProgressBar1.Value = 100)
         Dim s As String = Studio.UI(Function() f.LabelAvail.Text)
+        If ClickOK Then Studio.UI(Sub() f.ButtonOK.PerformClick())
         Studio.UI(Sub() f.Dispose())
         Return s
     End Function
@@ -184,15 +185,25 @@ Public Class SettingsTests
                            End Function)
             WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
             ' Studio 1.9.0 and the engine stand-in's 9.00 against what the server offers; versions
-            ' compare by number, so 1.10 is newer than 1.9.
-            File.WriteAllText(xml, "<updates><studiover>1.10.0</studiover><dllver>9.00</dllver><downloadlink>www.studio-updates.example/download</downloadlink></updates>")
-            Assert.Equal("A new version is available:", CheckForUpdates())
+            ' compare by number, so 1.10 is newer than 1.9. OK opens the download link, whole
+            ' though the dialog wraps it, in the program that shows addresses (MONO_HELP_VIEWER).
+            Dim link As String = "www.studio-updates.example/downloads/studio/releases/1.10.0/setup-with-engine.exe"
+            File.WriteAllText(xml, "<updates><studiover>1.10.0</studiover><dllver>9.00</dllver><downloadlink>" & link & "</downloadlink></updates>")
+            Dim opened As String = Path.Combine(Path.GetDirectoryName(xml), "opened")
+            Dim viewer As String = Path.Combine(Path.GetDirectoryName(xml), "viewer")
+            File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
+            Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+            Assert.Equal("A new version is available:", CheckForUpdates(True))
+            Studio.WaitFor(Function() File.Exists(opened))
+            Assert.Equal({"http://" & link}, File.ReadAllLines(opened))
             File.WriteAllText(xml, "<updates><studiover>1.9.0</studiover><dllver>9.00</dllver><downloadlink>www.studio-updates.example/download</downloadlink></updates>")
             Assert.Equal("You are using the latest version.", CheckForUpdates())
             server.Kill()
             server.WaitForExit()
             Assert.StartsWith("Online check was not successfull", CheckForUpdates())
         Finally
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
             If Not server.HasExited Then server.Kill()
             server.Dispose()
             WebRequest.DefaultWebProxy = proxy

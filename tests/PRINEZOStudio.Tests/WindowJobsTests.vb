@@ -192,6 +192,10 @@ Public Class WindowJobsTests
         Studio.UI(Sub() mf.ViewParamReportTab = True)
         Studio.UI(Sub() f.MIParamTest.PerformClick())
         Assert.True(Studio.UI(Function() f.MIParamTest.Checked))
+        ' The Parameter Test tab, dragged over a pane, is not taken there.
+        Dim over As New DragEventArgs(New DataObject(mf.m_fPrinezoTestParamsTabPage), 0, 10, 10, DragDropEffects.Move, DragDropEffects.None)
+        Studio.UI(Sub() Studio.Raise(mf.TabCtrlModel1, "OnDragOver", over))
+        Assert.Equal(DragDropEffects.None, over.Effect)
         TabMenu(mf, 2, mf.TSMItemCloseTab)
         Assert.True(Studio.UI(Function() mf.TabCtrlModel1.SelectedTab.Visible))
         TabMenu(mf, 2, mf.TSMItemCloseTab)
