@@ -183,7 +183,7 @@ Partial Public Class OptionsForm
         ' IsNumeric accepts decimal text, so the limit is checked as a Double, and "1023.9" is
         ' rejected.
         If Not IsNumeric(TBAMPLBufferMaxSize.Text) OrElse CDbl(TBAMPLBufferMaxSize.Text) < 1024 OrElse CDbl(TBAMPLBufferMaxSize.Text) > Integer.MaxValue Then
-            MsgBox("AMPL output buffer size must be at least 1024 bytes.", MsgBoxStyle.Exclamation)
+            MsgBox("AMPL output buffer size must be at least 1024 bytes and at most " & Integer.MaxValue & " bytes.", MsgBoxStyle.Exclamation)
             ' The last saved value is restored, and e.Cancel is left unset, so focus still leaves
             ' the box.
             TBAMPLBufferMaxSize.Text = m_fMainForm.m_iAMPLBufferMaxSize
