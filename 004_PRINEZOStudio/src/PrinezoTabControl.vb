@@ -23,10 +23,8 @@ Public Class PrinezoTabControl
 
             TabPage.Font = PrinezoTabControl.Font
             TabPage.Top = 0
-            ' The form is shown inside the page, filling it, and names the tab.
-            TabPage.Text = Form.Text
+            ' The form is shown inside the page, filling it.
             Form.TopLevel = False
-            Form.FormBorderStyle = FormBorderStyle.None
             Form.Dock = DockStyle.Fill
             TabPage.Controls.Add(Form)
             Form.Show()
