@@ -152,6 +152,17 @@ Public Class SettingsTests
         Return s
     End Function
 
+    ''' <summary>Makes the help viewer that Mono's Help runs (MONO_HELP_VIEWER) a script in the folder
+    ''' that notes what it got, and returns the file it notes it in.</summary>
+    Private Shared Function UseHelpViewer(ByVal Dir As String) As String
+        Dim opened As String = Path.Combine(Dir, "opened")
+        Dim viewer As String = Path.Combine(Dir, "viewer")
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
+        Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Return opened
+    End Function
+
     Private Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
@@ -189,11 +200,7 @@ Public Class SettingsTests
             ' though the dialog wraps it, in the program that shows addresses (MONO_HELP_VIEWER).
             Dim link As String = "www.studio-updates.example/downloads/studio/releases/1.10.0/setup-with-engine.exe"
             File.WriteAllText(xml, "<updates><studiover>1.10.0</studiover><dllver>9.00</dllver><downloadlink>" & link & "</downloadlink></updates>")
-            Dim opened As String = Path.Combine(Path.GetDirectoryName(xml), "opened")
-            Dim viewer As String = Path.Combine(Path.GetDirectoryName(xml), "viewer")
-            File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
-            Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
-            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+            Dim opened As String = UseHelpViewer(Path.GetDirectoryName(xml))
             Assert.Equal("A new version is available:", CheckForUpdates(True))
             Studio.WaitFor(Function() File.Exists(opened))
             Assert.Equal({"http://" & link}, File.ReadAllLines(opened))
@@ -212,13 +219,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub TheAboutAndReportBugLinksGoToTheProgramThatShowsThem()
-        ' The help viewer that Mono's Help runs (MONO_HELP_VIEWER) is a script that notes what it got.
-        Dim dir As String = Studio.NewFolder()
-        Dim opened As String = Path.Combine(dir, "opened")
-        Dim viewer As String = Path.Combine(dir, "viewer")
-        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
-        Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
-        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Dim opened As String = UseHelpViewer(Studio.NewFolder())
         Try
             Studio.UI(Sub()
                           Using a As New AboutForm, r As New ReportBugForm
