@@ -49,7 +49,7 @@ namespace PRINEZOEditor.Syntax.Schemes
         XmlScripts,
         /// <summary>Language is MPS (Mathematical Programming System model files)</summary>
         MPS,
-        /// <summary>Определяется при использовании нестандартной схемы</summary>
+        /// <summary>Language is set by a non-standard scheme</summary>
         Custom,
     }
 }
