@@ -1,4 +1,4 @@
-// STAND-IN for the engine's COM coclass LanroVio.PRINEZOModelClass (Interop.LanroVio.7.cs in 002):
+// STAND-IN for the engine's COM coclass LanroVio.PRINEZOModelClass (LanroVio/src/PRINEZOModelClass.cs):
 // the members the studio calls - reading, checking, converting, debugging, parameters, results.
 // Solving is in Solver.cs. Construction and the property setters never throw; numbers are read
 // and written with InvariantCulture.

@@ -1,5 +1,5 @@
-// STAND-IN for the engine's COM coclass LanroVio.PRINEZOModelClass (Interop.LanroVio.7.cs in 002).
-// No COM here: this managed class implements 002's interfaces and does the engine's work itself.
+// STAND-IN for the engine's COM coclass LanroVio.PRINEZOModelClass (LanroVio/src/PRINEZOModelClass.cs).
+// No COM here: this managed class implements the interop's interfaces and does the engine's work itself.
 // This file: the members the studio never calls (NotSupportedException); the rest is in
 // Engine.cs (reading, converting, parameters, results) and Solver.cs (solving).
 namespace LanroVio

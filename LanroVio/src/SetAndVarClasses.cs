@@ -99,56 +99,6 @@ namespace LanroVio
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.CustomMarshaler, MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         public virtual extern System.Collections.IEnumerator GetEnumerator();
     }
-    /// <summary>
-    /// Linear programming results use codes below 100 and integer programming results use codes
-    /// above 100, so the code range tells which solver phase produced the status.
-    /// </summary>
-    public enum PRINEZOSolutionStatusTyp
-    {
-        UndefinedSolutionStatus = 0,
-        LPOptimalSolution = 1,
-        LPInfeasible = 2,
-        LPUnbounded = 3,
-        LPOnlyPrimalFeasible = 4,
-        LPOnlyDualFeasible = 5,
-        IPOptimalSolution = 101,
-        IPSubOptimalSolution = 102,
-        IPNoSolution = 103,
-    }
-    /// <summary>
-    /// As with solution status, codes 1 to 99 come from the linear programming phase and 101 to 199
-    /// from the integer programming phase; within each phase, errors are in the tens and limit hits
-    /// in the twenties.
-    /// </summary>
-    public enum PRINEZOSolverStatusTyp
-    {
-        UndefinedSolverStatus = 0,
-        LPFinished = 1,
-        LPInputError = 10,
-        LPOutputError = 11,
-        LPNumericError = 12,
-        LPInternalSystemError = 13,
-        LPGeneralError = 14,
-        LPxmiterReached = 20,
-        LPxmxtlpReached = 21,
-        LPxmitipReached = 22,
-        LPxmxnenExceeded = 23,
-        LPxmxdskExceeded = 24,
-        LPOtherResourceLimitReached = 25,
-        LPxfriteReached = 99,
-        IPFinished = 101,
-        IPInputError = 110,
-        IPOutputError = 111,
-        IPNumericError = 112,
-        IPInternalSystemError = 113,
-        IPGeneralError = 114,
-        IPxmxnodReached = 120,
-        IPxmxminReached = 121,
-        IPxmxdskExceeded = 122,
-        IPNodesBufferTooSmall = 123,
-        IPOtherResourceLimitReached = 124,
-        IPxfrndsReached = 199,
-    }
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
