@@ -1,7 +1,7 @@
 Imports PRINEZOEditor
 Imports PRINEZOEditor.Editor
-Imports Syntax
-Imports SandDock
+Imports PRINEZOEditor.Syntax
+Imports TD.SandDock
 Imports System.Windows.Forms
 
 Partial Public Class MainForm

@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports SandDock
+Imports TD.SandDock
 Imports PRINEZOEditor.Editor
 
 Public Class OutputRoutines

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 Imports System.IO
-Imports SandDock
+Imports TD.SandDock
 Imports System.Drawing.Printing
 Imports Microsoft.VisualBasic
 
