@@ -143,7 +143,7 @@ Public Class CFileItem
 
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
             If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso (e.Data.GetData(DataFormats.FileDrop).Length = 1 _
-                And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String")) Then
+                And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is GetType(String)) Then
                 sDraggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
 

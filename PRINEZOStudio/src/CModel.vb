@@ -406,21 +406,21 @@ Public Class CModel
     ''' the model is reset with DoExceptionJobs.
     ''' </summary>
     Public Function ReadModelFile(ByVal sMOD As String, ByVal eiType As LanroVio.PRINEZOFileFormatType, ByRef PrinezoMInstance As LanroVio.PRINEZOModel) As Boolean
-        OutputWriteLn(vbCr & "Start parsing " & CStr(eiType.ToString) & " model file " & sMOD)
+        OutputWriteLn(vbCr & "Start parsing " & eiType.ToString & " model file " & sMOD)
         Try
             If Not PrinezoMInstance Is Nothing Then
                 PrinezoMInstance.ReadModel(sMOD, eiType)
             End If
         Catch exc As Exception
             Beep()
-            OutputWriteLn(("Error in " & CStr(eiType.ToString) & " Model! "))
+            OutputWriteLn(("Error in " & eiType.ToString & " Model! "))
             OutputWriteLn(("Error message: " & exc.Message))
             ModelForm.MarkSECodeLine(ExtractErrLineNr(exc.Message))
             DoExceptionJobs()
             Return False
         End Try
         OutputWriteLn("Model dimensions: " & CStr(PrinezoMInstance.NumberOfCols) & " columns, " & CStr(PrinezoMInstance.NumberOfRows) & " rows, " & CStr(PrinezoMInstance.NumberOfNZ) & " nonzeros.")
-        OutputWriteLn(CStr(eiType.ToString) & " model successfully read.")
+        OutputWriteLn(eiType.ToString & " model successfully read.")
         Return True
     End Function
 
@@ -562,8 +562,8 @@ Public Class CModel
     ''' </summary>
     Public Sub OptimizationFinished_PrinezoModelInstance() Handles PrinezoModelInstance.OptimizationFinished
         TimerProgress.Enabled = False
-        OutputWriteLn("Solver status: " & CStr(PrinezoModelInstance.SolverStatus.ToString))
-        OutputWriteLn("Solution status: " & CStr(PrinezoModelInstance.SolutionStatus.ToString))
+        OutputWriteLn("Solver status: " & PrinezoModelInstance.SolverStatus.ToString)
+        OutputWriteLn("Solution status: " & PrinezoModelInstance.SolutionStatus.ToString)
         If PrinezoModelInstance.LastSolverMessage <> "" Then
             OutputWriteLn("Last solver message: " & PrinezoModelInstance.LastSolverMessage)
         End If
@@ -995,7 +995,7 @@ Public Class CModel
 
         If m_bModelIsDirty Then
             ' Strips the " *" unsaved marker from the title, so "diet *" gives "diet".
-            Dim AskToSaveResult As MsgBoxResult = MsgBox("Changes to model have not been saved. Save model before closing?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Closing model " & CStr(IIf(ModelForm.ShowTabText.Contains(" *"), ModelForm.ShowTabText.Remove(ModelForm.ShowTabText.IndexOf(" *")), ModelForm.ShowTabText)).ToString)
+            Dim AskToSaveResult As MsgBoxResult = MsgBox("Changes to model have not been saved. Save model before closing?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Closing model " & CStr(IIf(ModelForm.ShowTabText.Contains(" *"), ModelForm.ShowTabText.Remove(ModelForm.ShowTabText.IndexOf(" *")), ModelForm.ShowTabText)))
             If AskToSaveResult = MsgBoxResult.Yes Then
                 SaveModel(False)
             End If
@@ -1138,17 +1138,15 @@ Public Class CModel
 
     Friend Sub SetDatNameInMPL(ByVal ModelFItem As CFileItem, ByVal OldFileName As String, ByVal NewFileName As String)
         Dim iLineNr As Integer
-        Dim tmpPoint As System.Drawing.Point
-        tmpPoint = CType(ModelFItem.PrinezoSyntaxEdit.Source, INavigate).Position
-        iLineNr = tmpPoint.Y
+        iLineNr = ModelFItem.PrinezoSyntaxEdit.Source.Position.Y
 
         ' Removes the " *" unsaved marker from both names.
         OldFileName = OldFileName.Replace(" *", "")
         NewFileName = NewFileName.Replace(" *", "")
         ' The note is inserted at the caret line. Its wording depends on whether the project file
         ' exists yet.
-        ModelFItem.PrinezoSyntaxEdit.Lines.Insert(iLineNr, ("! " & OldFileName & CStr(IIf(File.Exists(m_sFileNameModel), " has been ", " will be ").ToString & "saved as " & NewFileName & "! Change all occurrences of " & OldFileName & " with " & NewFileName & " surrounded by quotes!")))
-        OutputWriteLn(OldFileName & CStr(IIf(File.Exists(m_sFileNameModel), " has been ", " will be ").ToString & "saved as " & NewFileName & "! Change all occurrences of " & OldFileName & " with " & NewFileName & " surrounded by quotes!"))
+        ModelFItem.PrinezoSyntaxEdit.Lines.Insert(iLineNr, ("! " & OldFileName & CStr(IIf(File.Exists(m_sFileNameModel), " has been ", " will be ")) & "saved as " & NewFileName & "! Change all occurrences of " & OldFileName & " with " & NewFileName & " surrounded by quotes!"))
+        OutputWriteLn(OldFileName & CStr(IIf(File.Exists(m_sFileNameModel), " has been ", " will be ")) & "saved as " & NewFileName & "! Change all occurrences of " & OldFileName & " with " & NewFileName & " surrounded by quotes!")
         ModelFItem.Owner.SelectPrinezoTabPage(ModelFItem)
         ' The note sits at index iLineNr and is marked as iLineNr + 1, so MarkSECodeLine counts
         ' lines from 1.
@@ -1544,7 +1542,7 @@ Public Class CModel
             ' With a width of 20 the row format is "{0,-7} {1,-20}   {2,21:0.0######}". The IP
             ' column is appended only for IP models, and without it the fourth argument is
             ' ignored.
-            sFormatString = "{0,-7} {1,-" & CStr(iMaxNameLength.ToString) & "}   {2,21:0.0######}"
+            sFormatString = "{0,-7} {1,-" & iMaxNameLength.ToString & "}   {2,21:0.0######}"
             If CBool(BckGrndPrinezoModel.IsIPModel) Then
                 sFormatString = sFormatString & "{3,21:0.0######}"
             End If

@@ -151,7 +151,7 @@ Public Class DebugFileForm
             ' Only a drag of exactly one string file name is considered. With several files, or
             ' none (a dragged text), draggedFileName stays empty.
             If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso ((e.Data.GetData(DataFormats.FileDrop).Length = 1) And _
-                (e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is System.Type.GetType("System.String"))) Then
+                (e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is GetType(String))) Then
                 draggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
             End If
 

@@ -36,9 +36,9 @@ Public Class DebugModelForm
     Sub SetStartEndWhole()
         ' The full range runs from 1 to the model's column and row counts.
         Me.TBStartCol.Text = CStr(1)
-        Me.TBEndCol.Text = CType(Helper.ActiveModel.PrinezoModelInstance, IMOPSModel).NumberOfCols.ToString
+        Me.TBEndCol.Text = Helper.ActiveModel.PrinezoModelInstance.NumberOfCols.ToString
         Me.TBStartRow.Text = CStr(1)
-        Me.TBEndRow.Text = CType(Helper.ActiveModel.PrinezoModelInstance, IMOPSModel).NumberOfRows.ToString
+        Me.TBEndRow.Text = Helper.ActiveModel.PrinezoModelInstance.NumberOfRows.ToString
     End Sub
 
     Sub SetEnable(ByVal b As Boolean)
@@ -81,7 +81,7 @@ Public Class DebugModelForm
             Try
                 ' With no active model nothing is written and nothing is logged.
                 If Not ActiveModel() Is Nothing Then
-                    CType(ActiveModel.PrinezoModelInstance, IMOPSModel).WriteDebugModel(Me.TBFileName.Text, m_oStartRow, m_oEndRow, m_oStartCol, m_oEndCol)
+                    ActiveModel.PrinezoModelInstance.WriteDebugModel(Me.TBFileName.Text, m_oStartRow, m_oEndRow, m_oStartCol, m_oEndCol)
                     OutputWriteLn("Debug model successfully written to " & Me.TBFileName.Text)
                 End If
             Catch ex As Exception
@@ -126,28 +126,28 @@ Public Class DebugModelForm
         ' Resolution stops at the first name or index that does not exist. Fields after it keep
         ' their converted but unresolved values.
         Try
-            m_oStartCol = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_ColIndex(m_oStartCol)
+            m_oStartCol = ActiveModel.PrinezoModelInstance.get_ColIndex(m_oStartCol)
         Catch ex As Exception
             MsgBox("Column " & m_oStartCol.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
         End Try
 
         Try
-            m_oEndCol = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_ColIndex(m_oEndCol)
+            m_oEndCol = ActiveModel.PrinezoModelInstance.get_ColIndex(m_oEndCol)
         Catch ex As Exception
             MsgBox("Column " & m_oEndCol.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
         End Try
 
         Try
-            m_oStartRow = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_RowIndex(m_oStartRow)
+            m_oStartRow = ActiveModel.PrinezoModelInstance.get_RowIndex(m_oStartRow)
         Catch ex As Exception
             MsgBox("Row " & m_oStartRow.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
         End Try
 
         Try
-            m_oEndRow = CType(ActiveModel.PrinezoModelInstance, IMOPSModel).get_RowIndex(m_oEndRow)
+            m_oEndRow = ActiveModel.PrinezoModelInstance.get_RowIndex(m_oEndRow)
         Catch ex As Exception
             MsgBox("Row " & m_oEndRow.ToString & " does not exist.", MsgBoxStyle.Exclamation)
             Return False
@@ -168,7 +168,7 @@ Public Class DebugModelForm
 
     Private Sub TBEndCol_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TBEndCol.Validating
         If Not CheckIndices() Then
-            TBEndCol.Text = CStr(CType(ActiveModel.PrinezoModelInstance, IMOPSModel).NumberOfCols)
+            TBEndCol.Text = CStr(ActiveModel.PrinezoModelInstance.NumberOfCols)
         End If
     End Sub
 
@@ -181,7 +181,7 @@ Public Class DebugModelForm
 
     Private Sub TBEndRow_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TBEndRow.Validating
         If Not CheckIndices() Then
-            TBEndRow.Text = CStr(CType(ActiveModel.PrinezoModelInstance, IMOPSModel).NumberOfRows)
+            TBEndRow.Text = CStr(ActiveModel.PrinezoModelInstance.NumberOfRows)
         End If
     End Sub
 

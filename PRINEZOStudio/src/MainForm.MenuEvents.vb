@@ -291,7 +291,7 @@ Partial Public Class MainForm
         Next i
         'activate the last activated ModelForm
         If Not (frmActiveModel Is Nothing) AndAlso frmActiveModel.GetType Is GetType(ModelForm) Then
-            CType(frmActiveModel, ModelForm).Activate()
+            frmActiveModel.Activate()
         End If
         adcTmp = Nothing
         frmActiveModel = Nothing
@@ -619,7 +619,7 @@ Partial Public Class MainForm
             ' Four characters starting at index 6 of the DLL version string are compared with the
             ' minimum abortable version. If the string is shorter or the call fails, the form
             ' falls back to abortable.
-            m_IsAbortable = IsNewerVersion(sPRINEZODllAbortableMinVer, CStr(PRINEZOComCtrlGlobal.MOPSDLLVersion.Substring(6, 4)))
+            m_IsAbortable = IsNewerVersion(sPRINEZODllAbortableMinVer, PRINEZOComCtrlGlobal.MOPSDLLVersion.Substring(6, 4))
         Catch ex As Exception
             m_IsAbortable = True
         End Try

@@ -68,7 +68,7 @@ Partial Public Class MainForm
             LoadInto = New CFileItem(eFileTypes.eiDat, ActiveModel().ModelForm, System.IO.Path.GetFileNameWithoutExtension(sFileName), sFileName)
             If Helper.ActiveModel.ModelType = eModelTypes.eiMPL Then
                 Helper.ActiveModel.SetDatNameInMPL(Helper.ActiveModel.GetModelFItem(), System.IO.Path.GetFileName(sFileName), _
-                                                   CType(Helper.ActiveModel.ModelForm, TD.SandDock.DockControl).Text & "." & System.IO.Path.GetFileName(sFileName))
+                                                   Helper.ActiveModel.ModelForm.Text & "." & System.IO.Path.GetFileName(sFileName))
             End If
         Else
             'If needed, first close the current file
@@ -196,7 +196,7 @@ Partial Public Class MainForm
             If sdManager.GetDockControls.Length = 0 And dcOutput.Visible Then 'Mainform is visible, no model form
                 If Models.Count = 1 Then
                     oModel = CType(Models.Item(1), CModel)
-                    CType(oModel.ModelForm, TD.SandDock.DockControl).Activate()
+                    oModel.ModelForm.Activate()
                     Return True
                 Else
                     MsgBox("No model is presently active. Click on model to activate.", MsgBoxStyle.Information)

@@ -939,7 +939,7 @@ CFilItemFound:
 
             ' Parent.Parent.Parent assumes page, tab control, PanelCommon, form. Only moves
             ' between this form's two tab controls are accepted.
-            If CType(CurrDraggedTab.Parent.Parent.Parent, ModelForm) Is CType(Me, ModelForm) And (CType(CurrDraggedTab.Parent, PrinezoTabControl) Is CType(TabCtrlModel1, PrinezoTabControl) Or CType(CurrDraggedTab.Parent, PrinezoTabControl) Is CType(TabCtrlModel2, PrinezoTabControl)) Then
+            If CType(CurrDraggedTab.Parent.Parent.Parent, ModelForm) Is Me And (CType(CurrDraggedTab.Parent, PrinezoTabControl) Is TabCtrlModel1 Or CType(CurrDraggedTab.Parent, PrinezoTabControl) Is TabCtrlModel2) Then
                 e.Effect = DragDropEffects.Move
             Else
                 e.Effect = DragDropEffects.None

@@ -448,7 +448,7 @@ Public Class PrinezoProfileDGVEditor
         For Each PrinezoCtrl In PrinezoCtrlsCol
           ' Controls are visited in collection order, and check states alternate starting with
           ' checked.
-          If CType(PrinezoCtrl, CustomDataTypes.PRINEZOCtrl).PRINEZOParamOwner Is PrinezoParam Then
+          If PrinezoCtrl.PRINEZOParamOwner Is PrinezoParam Then
             DirectCast(PrinezoCtrl.ParamWinControl, CheckBox).Checked = ChBoxSwitchToVal
             ChBoxSwitchToVal = Not ChBoxSwitchToVal
           End If
@@ -457,7 +457,7 @@ Public Class PrinezoProfileDGVEditor
         Dim cbNextIdx As Int32 = 0
         Dim cbCurrParamWinCtrl As ComboBox
         For Each PrinezoCtrl In PrinezoCtrlsCol
-          If CType(PrinezoCtrl, CustomDataTypes.PRINEZOCtrl).PRINEZOParamOwner Is PrinezoParam Then
+          If PrinezoCtrl.PRINEZOParamOwner Is PrinezoParam Then
             cbCurrParamWinCtrl = DirectCast(PrinezoCtrl.ParamWinControl, ComboBox)
             ' In collection order each combo gets the next option, 0, 1, 2 and so on, so the
             ' columns start with different values.

@@ -29,7 +29,7 @@ Public Class PrinezoTabControl
             TabPage.Controls.Add(Form)
             Form.Show()
 
-            MyBase.Add(CType(TabPage, PrinezoTabPage))
+            MyBase.Add(TabPage)
             PrinezoTabControl.ResumeLayout()
             TabPage.ResumeLayout()
             Return TabPage
