@@ -101,31 +101,31 @@ Public Class CModel
     ''' Slot numbers must match SetProgressValuesToZero so each parameter resets its own field.
     ''' </summary>
     Private Sub CheckProgressValues()
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(0, PrinezoModelInstance.get_Parameter("xnodes").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(1, PrinezoModelInstance.get_Parameter("xipfun").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(2, PrinezoModelInstance.get_Parameter("xiter").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(3, PrinezoModelInstance.get_Parameter("xcmgap").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(4, PrinezoModelInstance.get_Parameter("xzlbnd").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(5, PrinezoModelInstance.get_Parameter("xzubnd").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(6, PrinezoModelInstance.get_Parameter("xnints").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(7, PrinezoModelInstance.get_Parameter("xiptim").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(8, PrinezoModelInstance.get_Parameter("xnif").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(9, PrinezoModelInstance.get_Parameter("xlpfun").ToString)
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(10, PrinezoModelInstance.get_Parameter("xlptim").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xnodes, PrinezoModelInstance.get_Parameter("xnodes").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xipfun, PrinezoModelInstance.get_Parameter("xipfun").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xiter, PrinezoModelInstance.get_Parameter("xiter").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xcmgap, PrinezoModelInstance.get_Parameter("xcmgap").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xzlbnd, PrinezoModelInstance.get_Parameter("xzlbnd").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xzubnd, PrinezoModelInstance.get_Parameter("xzubnd").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xnints, PrinezoModelInstance.get_Parameter("xnints").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xiptim, PrinezoModelInstance.get_Parameter("xiptim").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xnif, PrinezoModelInstance.get_Parameter("xnif").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xlpfun, PrinezoModelInstance.get_Parameter("xlpfun").ToString)
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xlptim, PrinezoModelInstance.get_Parameter("xlptim").ToString)
     End Sub
 
     Private Sub SetProgressValuesToZero()
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(0, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(1, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(2, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(3, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(4, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(5, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(6, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(7, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(8, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(9, CStr(0))
-        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(10, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xnodes, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xipfun, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xiter, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xcmgap, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xzlbnd, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xzubnd, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xnints, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xiptim, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xnif, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xlpfun, CStr(0))
+        ModelForm.m_fProgressValuesPRINEZOTabPage.SetCurrValues(eProgressValues.ei_xlptim, CStr(0))
     End Sub
 
     Private Function CalcTimeElapsingForAllProfiles(ByVal iTimeElapsed As Integer) As Integer
@@ -441,15 +441,15 @@ Public Class CModel
                     Exit Function
                 End If
             Case eModelTypes.eiMPS
-                If Not ReadModelFile(GetFileNameFromTabPage(eFileTypes.eiMPS), CType(0, LanroVio.PRINEZOFileFormatType), PrinezoModelInstance) Then
+                If Not ReadModelFile(GetFileNameFromTabPage(eFileTypes.eiMPS), LanroVio.PRINEZOFileFormatType.MPS, PrinezoModelInstance) Then
                     Exit Function
                 End If
             Case eModelTypes.eiTriplet
-                If Not ReadModelFile(GetFileNameFromTabPage(eFileTypes.eiTriplet), CType(1, LanroVio.PRINEZOFileFormatType), PrinezoModelInstance) Then
+                If Not ReadModelFile(GetFileNameFromTabPage(eFileTypes.eiTriplet), LanroVio.PRINEZOFileFormatType.Triplet, PrinezoModelInstance) Then
                     Exit Function
                 End If
             Case eModelTypes.eiLindo
-                If Not ReadModelFile(GetFileNameFromTabPage(eFileTypes.eiLindo), CType(2, LanroVio.PRINEZOFileFormatType), PrinezoModelInstance) Then
+                If Not ReadModelFile(GetFileNameFromTabPage(eFileTypes.eiLindo), LanroVio.PRINEZOFileFormatType.Lindo, PrinezoModelInstance) Then
                     Exit Function
                 End If
         End Select
@@ -721,15 +721,15 @@ Public Class CModel
                     Return False
                 End If
             Case eModelTypes.eiMPS
-                If Not ReadModelFile(GetFIFromFIType(eFileTypes.eiMPS).sFileName, CType(0, LanroVio.PRINEZOFileFormatType), PrinezoModelInstance) Then
+                If Not ReadModelFile(GetFIFromFIType(eFileTypes.eiMPS).sFileName, LanroVio.PRINEZOFileFormatType.MPS, PrinezoModelInstance) Then
                     Return False
                 End If
             Case eModelTypes.eiTriplet
-                If Not ReadModelFile(GetFIFromFIType(eFileTypes.eiTriplet).sFileName, CType(1, LanroVio.PRINEZOFileFormatType), PrinezoModelInstance) Then
+                If Not ReadModelFile(GetFIFromFIType(eFileTypes.eiTriplet).sFileName, LanroVio.PRINEZOFileFormatType.Triplet, PrinezoModelInstance) Then
                     Return False
                 End If
             Case eModelTypes.eiLindo
-                If Not ReadModelFile(GetFIFromFIType(eFileTypes.eiLindo).sFileName, CType(2, LanroVio.PRINEZOFileFormatType), PrinezoModelInstance) Then
+                If Not ReadModelFile(GetFIFromFIType(eFileTypes.eiLindo).sFileName, LanroVio.PRINEZOFileFormatType.Lindo, PrinezoModelInstance) Then
                     Return False
                 End If
         End Select

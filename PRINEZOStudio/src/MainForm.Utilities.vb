@@ -44,11 +44,9 @@ Partial Public Class MainForm
         Else
             If Helper.AskAddToActiveModel(eiFT, Helper.ActiveModel.ModelType) Then
                 Dim eAnswer As MsgBoxResult
-                ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, which is the Yes/No/Cancel button
-                ' set. That is why the answers tested below are Yes, No and Cancel.
                 eAnswer = MsgBox("Should file be loaded into active model?" & vbCrLf & _
                                  "If 'No' is selected a new model will be created.", _
-                                 MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question)
+                                 MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
                 If eAnswer = MsgBoxResult.Cancel Then Exit Sub
                 If eAnswer = MsgBoxResult.No Then NewModel(Helper.ModelTypeFromFileType(eiFT), System.IO.Path.GetFileName(System.IO.Path.GetFileNameWithoutExtension(sFileName)))
                 ' On Yes, appending goes ahead only when CurrOp is OpNone and
@@ -635,7 +633,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Sub OutputClear()
         PrinezoSyntaxEditOutput.Lines.Clear()
-        PrinezoSyntaxEditOutput.Text = "Ready." & Chr(13)
+        PrinezoSyntaxEditOutput.Text = "Ready." & vbCr
     End Sub
 
     Private Sub PrinezoSyntaxEditOutput_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PrinezoSyntaxEditOutput.DragDrop

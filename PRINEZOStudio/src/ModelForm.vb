@@ -1030,11 +1030,11 @@ CFilItemFound:
 
     End Sub
 
-    Public Delegate Sub ShowHProgressValuesTabPage(ByVal DoMaximize As Boolean)
-    Public Sub ShowProgressValuesTabPage(ByVal DoMaximize As Boolean)
+    Public Delegate Sub ShowHProgressValuesTabPage(ByVal IsLPModel As Boolean)
+    Public Sub ShowProgressValuesTabPage(ByVal IsLPModel As Boolean)
 
         If Me.InvokeRequired Then
-            Me.Invoke(New ShowHProgressValuesTabPage(AddressOf ShowProgressValuesTabPage), DoMaximize)
+            Me.Invoke(New ShowHProgressValuesTabPage(AddressOf ShowProgressValuesTabPage), IsLPModel)
         Else
 
             ' Showing progress always forces the vertical split and puts the progress page in the
@@ -1042,7 +1042,7 @@ CFilItemFound:
             If m_bVSplitOn = False Then fMainForm.SplitActiveModelVert(Me)
             m_fProgressValuesPRINEZOTabPage.Owner = TabCtrlModel2
             m_fProgressValuesPRINEZOTabPage.Parent = m_fProgressValuesPRINEZOTabPage.Owner
-            m_fProgressValuesPRINEZOTabPage.IsMaximizing(DoMaximize)
+            m_fProgressValuesPRINEZOTabPage.ShowLPOrIPRows(IsLPModel)
 
         End If
 

@@ -159,7 +159,7 @@ Public Class PrinezoProfileDGVEditor
         TmpPRINEZOParameter.ParamCtrl)
       ' Contains searches the whole list text as a substring, so any parameter name found inside
       ' a listed name is excluded too. Type 0 controls are never offered.
-      If TmpPRINEZOParameter.ParamCtrl <> 0 And Not ParamExcludeList.Contains(TmpPRINEZOParameter.ParamName) Then
+      If TmpPRINEZOParameter.ParamCtrl <> CustomDataTypes.eControl.eNix2 And Not ParamExcludeList.Contains(TmpPRINEZOParameter.ParamName) Then
         Me.colParameterID.Items.Add(TmpPRINEZOParameter.ParamID)
         Me.colParameterName.Items.Add(TmpPRINEZOParameter.ParamName)
       End If
@@ -232,12 +232,12 @@ Public Class PrinezoProfileDGVEditor
   Private Function MustSetDefaultValueInCell( _
     ByVal ThePRINEZOParameter As CustomDataTypes.PrinezoParameter, _
     ByVal RowIndex As Int32) As Boolean
-    ' if ThePRINEZOCtrl is a ChBox (4), then the default value must
+    ' if ThePRINEZOCtrl is an edit box, then the default value must
     ' be only set on the first column (to avoid mess in INI).
     Dim Res As Boolean = True
-    ' For type 4 a value is filled only in column 1. Another column gets one only when column 1
+    ' For an edit box a value is filled only in column 1. Another column gets one only when column 1
     ' has no Tag.
-    If ThePRINEZOParameter.ParamCtrl = 4 Then
+    If ThePRINEZOParameter.ParamCtrl = CustomDataTypes.eControl.eEditBox Then
       If Me.Item(1, RowIndex).Tag <> "" Then
         Res = False
       End If
@@ -443,7 +443,7 @@ Public Class PrinezoProfileDGVEditor
   Private Sub SetCtrlValues(ByVal PrinezoParam As CustomDataTypes.PrinezoParameter)
     Dim PrinezoCtrl As CustomDataTypes.PRINEZOCtrl
     Select Case PrinezoParam.ParamCtrl
-      Case 2 ' chBox
+      Case CustomDataTypes.eControl.eCheckBox
         Dim ChBoxSwitchToVal As Boolean = True
         For Each PrinezoCtrl In PrinezoCtrlsCol
           ' Controls are visited in collection order, and check states alternate starting with
@@ -453,7 +453,7 @@ Public Class PrinezoProfileDGVEditor
             ChBoxSwitchToVal = Not ChBoxSwitchToVal
           End If
         Next
-      Case 1, 3 ' ComboBox
+      Case CustomDataTypes.eControl.eRadioButton, CustomDataTypes.eControl.eComboBox
         Dim cbNextIdx As Int32 = 0
         Dim cbCurrParamWinCtrl As ComboBox
         For Each PrinezoCtrl In PrinezoCtrlsCol
@@ -502,8 +502,8 @@ Public Class PrinezoProfileDGVEditor
     ' already hold a parameter, since GetPRINEZOParameterOnRow returns Nothing otherwise, and none
     ' of these terms short-circuit.
     Dim PrinezoCtrlCanBeCreated As Boolean = _
-        (ColumnIndex <= (GetPRINEZOParameterOnRow(RowIndex).ParamNumOfOpt And CInt(GetPRINEZOParameterOnRow(RowIndex).ParamCtrl <> 4))) _
-      Or ((GetPRINEZOParameterOnRow(RowIndex).ParamCtrl = 4) _
+        (ColumnIndex <= (GetPRINEZOParameterOnRow(RowIndex).ParamNumOfOpt And CInt(GetPRINEZOParameterOnRow(RowIndex).ParamCtrl <> CustomDataTypes.eControl.eEditBox))) _
+      Or ((GetPRINEZOParameterOnRow(RowIndex).ParamCtrl = CustomDataTypes.eControl.eEditBox) _
       And (MustSetDefaultValueInCell(GetPRINEZOParameterOnRow(RowIndex), RowIndex) Or CellDoubleClicked))
     Dim PrinezoCtrlKey As String = CStr(ColumnIndex) & " " & CStr(RowIndex)
     If PrinezoCtrlCanBeCreated Then

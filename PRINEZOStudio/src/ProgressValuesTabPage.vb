@@ -15,8 +15,8 @@ Partial Public Class ProgressValuesTabPage
     End Sub
 
     ''' <summary>
-    ''' The row order fixes the indexes that SetCurrValues and IsMaximizing use, so the three must
-    ''' be kept in step.
+    ''' The rows stand in the order of eProgressValues, whose values SetCurrValues and
+    ''' ShowLPOrIPRows use as row indexes.
     ''' </summary>
     Private Sub DefineRows()
         Dim i As Integer = 0
@@ -24,17 +24,17 @@ Partial Public Class ProgressValuesTabPage
             DGViewValues.Rows.Add()
             DGViewValues.Rows(i).Height = 18
         Next
-        DGViewValues.Rows(0).Cells("ColPropertyName").Value = "Nodes processed"
-        DGViewValues.Rows(1).Cells("ColPropertyName").Value = "IP function value"
-        DGViewValues.Rows(2).Cells("ColPropertyName").Value = "Iterations"
-        DGViewValues.Rows(3).Cells("ColPropertyName").Value = "Global gap in % "
-        DGViewValues.Rows(4).Cells("ColPropertyName").Value = "Current lower bound of all waiting nodes"
-        DGViewValues.Rows(5).Cells("ColPropertyName").Value = "Current upper bound of all waiting nodes"
-        DGViewValues.Rows(6).Cells("ColPropertyName").Value = "Number of integer solutions"
-        DGViewValues.Rows(7).Cells("ColPropertyName").Value = "IP Time"
-        DGViewValues.Rows(8).Cells("ColPropertyName").Value = "Number of infeasibilities"
-        DGViewValues.Rows(9).Cells("ColPropertyName").Value = "LP function value"
-        DGViewValues.Rows(10).Cells("ColPropertyName").Value = "LP Time"
+        DGViewValues.Rows(eProgressValues.ei_xnodes).Cells("ColPropertyName").Value = "Nodes processed"
+        DGViewValues.Rows(eProgressValues.ei_xipfun).Cells("ColPropertyName").Value = "IP function value"
+        DGViewValues.Rows(eProgressValues.ei_xiter).Cells("ColPropertyName").Value = "Iterations"
+        DGViewValues.Rows(eProgressValues.ei_xcmgap).Cells("ColPropertyName").Value = "Global gap in % "
+        DGViewValues.Rows(eProgressValues.ei_xzlbnd).Cells("ColPropertyName").Value = "Current lower bound of all waiting nodes"
+        DGViewValues.Rows(eProgressValues.ei_xzubnd).Cells("ColPropertyName").Value = "Current upper bound of all waiting nodes"
+        DGViewValues.Rows(eProgressValues.ei_xnints).Cells("ColPropertyName").Value = "Number of integer solutions"
+        DGViewValues.Rows(eProgressValues.ei_xiptim).Cells("ColPropertyName").Value = "IP Time"
+        DGViewValues.Rows(eProgressValues.ei_xnif).Cells("ColPropertyName").Value = "Number of infeasibilities"
+        DGViewValues.Rows(eProgressValues.ei_xlpfun).Cells("ColPropertyName").Value = "LP function value"
+        DGViewValues.Rows(eProgressValues.ei_xlptim).Cells("ColPropertyName").Value = "LP Time"
 
     End Sub
 
@@ -64,23 +64,21 @@ Partial Public Class ProgressValuesTabPage
     ''' True shows infeasibilities, LP function value and iterations. False shows the IP rows and
     ''' iterations. IP Time and LP Time stay hidden either way.
     ''' </summary>
-    Public Sub IsMaximizing(ByVal DoMaximize As Boolean)
+    Public Sub ShowLPOrIPRows(ByVal IsLPModel As Boolean)
 
-        '//-- Minimizing
-
-        DGViewValues.Rows(0).Visible = Not DoMaximize   '//-- Nodes
-        DGViewValues.Rows(1).Visible = Not DoMaximize   '//-- IP function value
-        DGViewValues.Rows(3).Visible = Not DoMaximize   '//-- Current global gap
-        DGViewValues.Rows(7).Visible = False            '//-- IP Time
-        DGViewValues.Rows(2).Visible = Not DoMaximize   '//-- Iterations
-        DGViewValues.Rows(4).Visible = Not DoMaximize   '//-- Current lower bound
-        DGViewValues.Rows(5).Visible = Not DoMaximize   '//-- Current upper bound
-        DGViewValues.Rows(6).Visible = Not DoMaximize   '//-- Number of integer solutions
-        DGViewValues.Rows(8).Visible = DoMaximize       '//-- Number of infeasibilities
-        DGViewValues.Rows(9).Visible = DoMaximize       '//-- LP funcitonvalue
-        DGViewValues.Rows(10).Visible = False           '//-- LP Time
+        DGViewValues.Rows(eProgressValues.ei_xnodes).Visible = Not IsLPModel   '//-- Nodes
+        DGViewValues.Rows(eProgressValues.ei_xipfun).Visible = Not IsLPModel   '//-- IP function value
+        DGViewValues.Rows(eProgressValues.ei_xcmgap).Visible = Not IsLPModel   '//-- Current global gap
+        DGViewValues.Rows(eProgressValues.ei_xiptim).Visible = False            '//-- IP Time
+        DGViewValues.Rows(eProgressValues.ei_xiter).Visible = Not IsLPModel   '//-- Iterations
+        DGViewValues.Rows(eProgressValues.ei_xzlbnd).Visible = Not IsLPModel   '//-- Current lower bound
+        DGViewValues.Rows(eProgressValues.ei_xzubnd).Visible = Not IsLPModel   '//-- Current upper bound
+        DGViewValues.Rows(eProgressValues.ei_xnints).Visible = Not IsLPModel   '//-- Number of integer solutions
+        DGViewValues.Rows(eProgressValues.ei_xnif).Visible = IsLPModel       '//-- Number of infeasibilities
+        DGViewValues.Rows(eProgressValues.ei_xlpfun).Visible = IsLPModel       '//-- LP funcitonvalue
+        DGViewValues.Rows(eProgressValues.ei_xlptim).Visible = False           '//-- LP Time
         ' This repeats the earlier Iterations setting, so that row is always shown.
-        DGViewValues.Rows(2).Visible = True             '//-- Iterations
+        DGViewValues.Rows(eProgressValues.ei_xiter).Visible = True             '//-- Iterations
 
     End Sub
 

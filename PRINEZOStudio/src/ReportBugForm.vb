@@ -16,13 +16,13 @@ Partial Public Class ReportBugForm
         Handles MyBase.Load
 
         LabelIntro.Text = _
-            "PRINEZO Studio is still in an early version and bugs are more than likely." & Chr(13) & Chr(10) & _
-            "Please help us to improve this application by reporting bugs" & Chr(13) & Chr(10) & _
+            "PRINEZO Studio is still in an early version and bugs are more than likely." & vbCrLf & _
+            "Please help us to improve this application by reporting bugs" & vbCrLf & _
             "or 'odd' behaviour to:"
 
         LabelPeter.Text = _
             "for bugs in the PRINEZO Studio application, PRINEZO Component etc." & _
-            " as well as for general comments." & Chr(13) & Chr(10) & _
+            " as well as for general comments." & vbCrLf & _
             "You may also call +49 (123) 45 67 89 -10."
 
     End Sub
