@@ -604,7 +604,6 @@ Public Class CFileItem
         ' 1024 = 5,242,880 bytes.
         If FileLen(sFileName) > Helper.fMainForm.m_iFileBiggerThanMBs * 1024 * 1024 And Me.bIsModelFile And Not Me.bFileLoadedCompletely Then
             Dim oStrReader As StreamReader
-            Dim i As Integer = 0
 
             oStrReader = File.OpenText(sFileName)
 

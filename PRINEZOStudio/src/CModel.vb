@@ -207,7 +207,7 @@ Public Class CModel
     ''' Stops the solver thread, then drops items whose file no longer exists, so the project file
     ''' saved below lists only existing files. Each item's watcher is disabled before the check.
     ''' </summary>
-    Public Sub Closem_cModel()
+    Public Sub CloseModel()
         If Not PrinezoModelInstance Is Nothing Then
             PrinezoModelInstance.KillThread()
         End If
@@ -1330,7 +1330,7 @@ Public Class CModel
     ''' <summary>
     ''' Returns True when any item has bFileLoadedCompletely set, and False for an empty collection.
     ''' </summary>
-    Public Function ContainsReadOnlyItems() As Boolean
+    Public Function ContainsCompletelyLoadedItems() As Boolean
         Dim fItmp As CFileItem
         For Each fItmp In colFileItems
             If fItmp.bFileLoadedCompletely Then
@@ -1596,8 +1596,6 @@ Public Class CModel
         Try
             m_sFileNamePROTemp = Path.GetTempFileName
             axPRINEZO.ResetParameters()
-            Dim sFileNamePROTemp As String
-            sFileNamePROTemp = m_sFileNamePROTemp
             Dim tmpPrinezoProfile As CPrinezoProfile
             If File.Exists(m_sFileNamePRO) Then
                 tmpPrinezoProfile = New CPrinezoProfile(Path.GetDirectoryName(m_sFileNamePRO), Path.GetFileNameWithoutExtension(m_sFileNamePRO), True, 0)

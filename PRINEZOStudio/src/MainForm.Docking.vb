@@ -33,12 +33,12 @@ Partial Public Class MainForm
     ''' <remarks>Use this handler to write to the output window when on a different thread</remarks>
     Public Delegate Sub OutputWriteH(ByVal s As String)
     ''' <summary>Checks if a project is already opened</summary>
-    ''' <param name="CheckIfModelOpened">
+    ''' <param name="sModelFileName">
     ''' Name of project file to check
     ''' </param>
     ''' <returns>True if project already opened</returns>
     ''' <remarks></remarks>
-    Public Delegate Function ProjectHOpened(ByVal CheckIfModelOpened As String) As Boolean
+    Public Delegate Function ProjectHOpened(ByVal sModelFileName As String) As Boolean
 
 #End Region
 

@@ -32,7 +32,7 @@ Partial Public Class MainForm
             Return MIConvertModelTo.Enabled
         End Get
         Set(ByVal aValue As Boolean)
-            Dim aNotActiveModel As Boolean
+            Dim bNoModelOperates As Boolean
 
             ' Nothing is changed while the form is disposing, because its menu and toolbar
             ' controls are being torn down.
@@ -41,21 +41,21 @@ Partial Public Class MainForm
             MIRenameVariables.Enabled = aValue
             MIWriteDebugModel.Enabled = aValue
             ' ModelOperates is read once, so every item below sees the same state.
-            aNotActiveModel = Not ModelOperates()
-            ToolBarButtonCkeck.Enabled = aValue And aNotActiveModel
-            ToolBarButtonOptimize.Enabled = aValue And aNotActiveModel
-            ToolBarButtonPrinezoParameter.Enabled = aValue And aNotActiveModel
+            bNoModelOperates = Not ModelOperates()
+            ToolBarButtonCkeck.Enabled = aValue And bNoModelOperates
+            ToolBarButtonOptimize.Enabled = aValue And bNoModelOperates
+            ToolBarButtonPrinezoParameter.Enabled = aValue And bNoModelOperates
             ' AMPL execution is offered only while GNU mode is off; the same rule applies to
             ' MIExecuteAMPL below.
-            ToolBarButtonAMPL.Enabled = Not ToolBarButtonGNU.Pushed And aValue And aNotActiveModel
-            ToolBarButtonGNU.Enabled = aValue And aNotActiveModel
-            MIMOPSCheckModelSyntax.Enabled = aValue And aNotActiveModel
-            MIMOPSOptimizeModel.Enabled = aValue And aNotActiveModel
-            MIParamTest.Enabled = aValue And aNotActiveModel
-            MIMOPSParameters.Enabled = aValue And aNotActiveModel
-            MIExecuteAMPL.Enabled = Not ToolBarButtonGNU.Pushed And aValue And aNotActiveModel
+            ToolBarButtonAMPL.Enabled = Not ToolBarButtonGNU.Pushed And aValue And bNoModelOperates
+            ToolBarButtonGNU.Enabled = aValue And bNoModelOperates
+            MIMOPSCheckModelSyntax.Enabled = aValue And bNoModelOperates
+            MIMOPSOptimizeModel.Enabled = aValue And bNoModelOperates
+            MIParamTest.Enabled = aValue And bNoModelOperates
+            MIMOPSParameters.Enabled = aValue And bNoModelOperates
+            MIExecuteAMPL.Enabled = Not ToolBarButtonGNU.Pushed And aValue And bNoModelOperates
 
-            MIGNU.Enabled = aValue And aNotActiveModel
+            MIGNU.Enabled = aValue And bNoModelOperates
             ToolBarButtonSaveModel.Enabled = aValue
             ToolBarButtonSaveModelAs.Enabled = aValue
             ToolBarButtonCloseModel.Enabled = aValue
@@ -69,7 +69,7 @@ Partial Public Class MainForm
             If Not ActiveModel() Is Nothing Then
                 ToolBarButtonPrinezoParameter.Enabled = ActiveModel.CurrOp = CurrentOp.OpNone
             End If
-            aNotActiveModel = False
+            bNoModelOperates = False
         End Set
     End Property
 
@@ -686,7 +686,6 @@ Partial Public Class MainForm
 
     Private Sub NewModel(ByVal eiFileType As eFileTypes, ByVal ModelFIsFileName As String, ByVal IsConverted As Boolean)
         Dim Model As CModel
-        Dim ModelName As String
 
         Model = New CModel()
         Model.ModelType = Helper.ModelTypeFromFileType(eiFileType)
@@ -694,8 +693,7 @@ Partial Public Class MainForm
         Model.GetModelFItem.sFileName = ModelFIsFileName
         Model.GetModelFItem.LoadFile(False)
         ' The model is named after its file, e.g. "C:\m\plan.mod" gives "plan".
-        ModelName = Path.GetFileNameWithoutExtension(ModelFIsFileName)
-        Model.ModelName = ModelName
+        Model.ModelName = Path.GetFileNameWithoutExtension(ModelFIsFileName)
         Models.Add(Model)
 
     End Sub

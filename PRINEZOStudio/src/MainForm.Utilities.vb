@@ -50,9 +50,9 @@ Partial Public Class MainForm
                 If eAnswer = MsgBoxResult.Cancel Then Exit Sub
                 If eAnswer = MsgBoxResult.No Then NewModel(Helper.ModelTypeFromFileType(eiFT), System.IO.Path.GetFileName(System.IO.Path.GetFileNameWithoutExtension(sFileName)))
                 ' On Yes, appending goes ahead only when CurrOp is OpNone and
-                ' ContainsReadOnlyItems is True. Otherwise nothing is loaded.
+                ' ContainsCompletelyLoadedItems is True. Otherwise nothing is loaded.
                 If eAnswer = MsgBoxResult.Yes And _
-                  ((Not ActiveModel.CurrOp = CurrentOp.OpNone) Or (Not ActiveModel.ContainsReadOnlyItems)) Then
+                  ((Not ActiveModel.CurrOp = CurrentOp.OpNone) Or (Not ActiveModel.ContainsCompletelyLoadedItems)) Then
                     MsgBox("Cannot append to a partly loaded or processing model!")
                     Return
                 End If
@@ -108,7 +108,7 @@ Partial Public Class MainForm
         If (Not Helper.ActiveModel.m_sFileNameModel Is Nothing) Then Helper.ActiveModel().SaveModel(False)
     End Sub
 
-    Public Sub ConvertTo(ByVal eiFT As eFileTypes, ByVal eiMTF As lanrovio.PRINEZOFileFormatType, ByVal bRenameVariables As Boolean)
+    Public Sub ConvertTo(ByVal eiFT As eFileTypes, ByVal eiMTF As LanroVio.PRINEZOFileFormatType, ByVal bRenameVariables As Boolean)
         Dim sModelName As String
         Dim sErr As String
 
@@ -563,11 +563,11 @@ Partial Public Class MainForm
         MINewModelMPL.Visible = IsMPLRegistered
     End Sub
 
-    Public Function ProjectOpened(ByVal CheckIfModelOpened As String) As Boolean
+    Public Function ProjectOpened(ByVal sModelFileName As String) As Boolean
         Dim dcDockControls() As Object
         Dim i As Integer
         If InvokeRequired Then
-            Return CBool(Me.Invoke(New ProjectHOpened(AddressOf ProjectOpened), New Object() {CheckIfModelOpened}))
+            Return CBool(Me.Invoke(New ProjectHOpened(AddressOf ProjectOpened), New Object() {sModelFileName}))
         Else
             dcDockControls = sdManager.GetDockControls
             For i = 0 To dcDockControls.Length - 1
@@ -575,7 +575,7 @@ Partial Public Class MainForm
                     If Not (CType(dcDockControls(i), ModelForm).m_cModel.m_sFileNameModel Is Nothing) Then
                         ' The path comparison ignores case. The matching model window is
                         ' activated.
-                        If CType(dcDockControls(i), ModelForm).m_cModel.m_sFileNameModel.ToUpper = CheckIfModelOpened.ToUpper Then
+                        If CType(dcDockControls(i), ModelForm).m_cModel.m_sFileNameModel.ToUpper = sModelFileName.ToUpper Then
                             CType(dcDockControls(i), TD.SandDock.DockControl).Activate()
                             dcDockControls = Nothing
                             Return True

@@ -290,7 +290,7 @@ CFilItemFound:
             End If
         Next
 
-        m_cModel.Closem_cModel()
+        m_cModel.CloseModel()
 
         'Dispose
         Me.PrgBarAll.Dispose()

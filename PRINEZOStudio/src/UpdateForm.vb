@@ -51,7 +51,6 @@ Public Class UpdateForm
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        Dim sExisting As String = ""
         ProgressBar1.Value = 100
         If bCheckSuccessfull = True Then
             If Helper.IsNewerVersion(sPRINEZODllVersion, Helper.sNewDllVer) Or Helper.IsNewerVersion(Helper.sPRINEZOStudioVersion, Helper.sNewStudioVer) Then
