@@ -11,15 +11,15 @@ Partial Public Class MainForm
     'MANAGES STARTUP FILE
     Dim m_colMRUList As New Collection              'to Manage Most Recently Used list
     ''' <summary>
-    ''' The bound 4 is the upper index, so this array holds five menu items, indices 0 to 4. Any
-    ''' loop over it must run to 4 inclusive, or to UBound, to cover the last slot.
+    ''' The bound 4 is the upper index, so this array has five slots; the MRU list fills and reads
+    ''' only 0 to 3, one for each of its four entries.
     ''' </summary>
     Dim m_miaMRUList(4) As MenuItem                 'the array of menu items for MRU list
     'Most recently used file specification
     Dim m_CFileItemActive As CFileItem       'active mru file name
     ''' <summary>
-    ''' This starts False. Nothing shown in this class sets it, so any abort behaviour depends on
-    ''' code elsewhere.
+    ''' This starts False. MainForm_Load sets it from the engine's version (True when the version
+    ''' can't be read).
     ''' </summary>
     Dim m_IsAbortable As Boolean = False
 
