@@ -6,14 +6,14 @@ namespace LanroVio
     
     
     /// <summary>
-    /// Flags 4288 combine TypeLibTypeFlags FDual, FNonExtensible and FDispatchable, so calls bind
+    /// The flags FDual, FNonExtensible and FDispatchable make it a dual interface, so calls bind
     /// through the vtable and the declaration order of every member below must match the type
     /// library exactly. Inserting, removing or reordering a member shifts every later slot and
     /// makes calls land on the wrong native function without any error. Each method lacks
     /// PreserveSig, so a failing HRESULT from the solver surfaces as a COMException instead of a
     /// return code.
     /// </summary>
-    [TypeLibType(((short)(4288)))]
+    [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     [Guid("77B9B4A4-4155-4741-9453-B8721CFEF44F")]
     [ComImport()]
     public interface IMOPSModel
@@ -179,11 +179,11 @@ namespace LanroVio
         void SetNZStair([MarshalAs(UnmanagedType.Struct)] [In()] object RowIndices, [MarshalAs(UnmanagedType.Struct)] [In()] object ColIndices, [MarshalAs(UnmanagedType.Struct)] [In()] object Nonzeros);
         
         /// <summary>
-        /// Flags 65 are FRestricted and FHidden, so scripting clients cannot call this member. It
+        /// Restricted and hidden, so scripting clients cannot call this member. It
         /// stays declared only to keep the vtable slot in place.
         /// </summary>
         [DispId(20)]
-        [TypeLibFunc(((short)(65)))]
+        [TypeLibFunc(TypeLibFuncFlags.FRestricted | TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void SetRequiresSaveProperties(int bSave);
         
@@ -227,12 +227,12 @@ namespace LanroVio
         int get_ColIndex([MarshalAs(UnmanagedType.Struct)] [In()] object ColName);
         
         /// <summary>
-        /// Flag 1024 is FNonBrowsable, which only hides the member from browsers. It is still
+        /// FNonBrowsable only hides the member from browsers. It is still
         /// callable and still holds its vtable slot.
         /// </summary>
         [DispId(104)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         double get_ColIPSol([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(105)]
@@ -244,7 +244,7 @@ namespace LanroVio
         
         [DispId(106)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         double get_ColLPSol([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         /// <summary>
@@ -254,22 +254,22 @@ namespace LanroVio
         [DispId(107)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         string get_ColName([In()] int Index);
         
         [DispId(107)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         void set_ColName([In()] int Index, [MarshalAs(UnmanagedType.BStr)] [In()] string pVal);
         
         [DispId(108)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         double get_ColRedCost([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(109)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         PRINEZOColRowStatusType get_ColStatus([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(110)]
@@ -327,7 +327,7 @@ namespace LanroVio
         
         [DispId(138)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         double get_RowDual([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(144)]
@@ -336,7 +336,7 @@ namespace LanroVio
         
         [DispId(137)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         double get_RowIPSol([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(133)]
@@ -348,23 +348,23 @@ namespace LanroVio
         
         [DispId(136)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         double get_RowLPSol([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(135)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         string get_RowName([In()] int Index);
         
         [DispId(135)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         void set_RowName([In()] int Index, [MarshalAs(UnmanagedType.BStr)] [In()] string pVal);
         
         [DispId(139)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(1024)))]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         PRINEZOColRowStatusType get_RowStatus([MarshalAs(UnmanagedType.Struct)] [In()] object Index);
         
         [DispId(134)]
@@ -375,16 +375,16 @@ namespace LanroVio
         void set_RowRHS([MarshalAs(UnmanagedType.Struct)] [In()] object Index, [In()] double pVal);
         
         /// <summary>
-        /// Flag 64 is FHidden. bsName is a BSTR passed by reference, so the native side may rewrite
+        /// Hidden. bsName is a BSTR passed by reference, so the native side may rewrite
         /// the caller's string.
         /// </summary>
         [DispId(10)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void _AddVarSetElement([MarshalAs(UnmanagedType.BStr)] [In()] ref string bsName, [MarshalAs(UnmanagedType.IDispatch)] object pIMOPSVarSet);
         
         [DispId(38)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void _AddResSetElement([MarshalAs(UnmanagedType.BStr)] [In()] ref string bsName, [MarshalAs(UnmanagedType.IDispatch)] object pIMOPSResSet);
         
@@ -392,12 +392,12 @@ namespace LanroVio
         /// Index1 is output only. Its value is undefined if the call throws.
         /// </summary>
         [DispId(140)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void VarSetStartIndex([MarshalAs(UnmanagedType.IDispatch)] [In()] object pIMOPSVarSet, out int Index1);
         
         [DispId(141)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void ResSetStartIndex([MarshalAs(UnmanagedType.IDispatch)] [In()] object pIMOPSResSet, out int Index1);
         
@@ -407,23 +407,23 @@ namespace LanroVio
         /// be passed.
         /// </summary>
         [DispId(15)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void _ChangeCol([In()] int lIndex0, [In()] ref double pdLB, [In()] ref double pdUB, [In()] ref PRINEZOColType peType, [In()] ref double pdCost, [MarshalAs(UnmanagedType.BStr)] [In()] ref string pbsName);
         
         [DispId(31)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void _ChangeRow([In()] int lIndex0, [In()] ref double pdLB, [In()] ref double pdUB, [MarshalAs(UnmanagedType.BStr)] [In()] ref string pbsName);
         
         [DispId(34)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void _ClearPRINEZOResSet([MarshalAs(UnmanagedType.IDispatch)] [In()] object PRINEZOResSet);
         
         [DispId(35)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         void _ClearPRINEZOVarSet([MarshalAs(UnmanagedType.IDispatch)] [In()] object PRINEZOVarSet);
         
         /// <summary>
@@ -432,12 +432,12 @@ namespace LanroVio
         /// </summary>
         [DispId(40)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         void ReadAMPLStub([MarshalAs(UnmanagedType.BStr)] string StubFileName);
         
         [DispId(41)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         void _WriteAMPLSolStub([MarshalAs(UnmanagedType.BStr)] string StubFileName);
     
         // The members below are properties the studio reads and writes that the type library

@@ -17,25 +17,9 @@ namespace LanroVio {
         /// </summary>
         private void Init() {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = default(System.Runtime.InteropServices.ComTypes.IConnectionPoint);
-            System.Guid tmp_guid = new System.Guid(new byte[] {
-                        70,
-                        151,
-                        148,
-                        105,
-                        128,
-                        173,
-                        231,
-                        76,
-                        167,
-                        184,
-                        86,
-                        179,
-                        9,
-                        21,
-                        227,
-                        243});
+            System.Guid tmp_guid = typeof(_IMOPSModelEvents).GUID;
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp_guid, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
