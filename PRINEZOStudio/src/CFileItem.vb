@@ -142,12 +142,7 @@ Public Class CFileItem
         Dim sDraggedFileName As String = ""
 
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
-            If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso (e.Data.GetData(DataFormats.FileDrop).Length = 1 _
-                And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is GetType(String)) Then
-                sDraggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
-            End If
-
-            If Helper.IsFileExtensionValid(sDraggedFileName) Then
+            If Helper.fMainForm.GetDDFilename(sDraggedFileName, e) Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.None

@@ -148,14 +148,7 @@ Public Class DebugFileForm
         Dim draggedFileName As String = ""
         ' If the source does not allow Copy, e.Effect is left as it is.
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
-            ' Only a drag of exactly one string file name is considered. With several files, or
-            ' none (a dragged text), draggedFileName stays empty.
-            If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso ((e.Data.GetData(DataFormats.FileDrop).Length = 1) And _
-                (e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is GetType(String))) Then
-                draggedFileName = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
-            End If
-
-            If PRINEZOStudio.Helper.IsFileExtensionValid(draggedFileName) Then
+            If fMainForm.GetDDFilename(draggedFileName, e) Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.None

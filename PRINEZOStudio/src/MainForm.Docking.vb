@@ -47,12 +47,7 @@ Partial Public Class MainForm
 
         ' When the source does not allow Copy, e.Effect is left as it was.
         If (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
-            ' Only a drop of exactly one file is considered. With several files, or none (a dragged
-            ' text), FileString stays empty and is still passed to the extension check below.
-            If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso (e.Data.GetData(DataFormats.FileDrop).Length = 1 And e.Data.GetData(DataFormats.FileDrop).GetValue(0).GetType Is GetType(String)) Then
-                FileString = e.Data.GetData(DataFormats.FileDrop).GetValue(0)
-            End If
-            If Helper.IsFileExtensionValid(FileString) Then
+            If GetDDFilename(FileString, e) Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.None

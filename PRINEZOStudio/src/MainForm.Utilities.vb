@@ -457,7 +457,7 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Function GetDDFilename(ByRef sFileName As String, ByVal e As System.Windows.Forms.DragEventArgs) As Boolean
+    Friend Function GetDDFilename(ByRef sFileName As String, ByVal e As System.Windows.Forms.DragEventArgs) As Boolean
 
         ' Only a copy drop of exactly one file name with a valid extension is accepted; a drag
         ' without file names (a text) has no FileDrop data.
